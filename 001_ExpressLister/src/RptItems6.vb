@@ -1,0 +1,61 @@
+Public Class RptItems6
+    Inherits List(Of RptItem6)
+
+End Class
+Public Class RptItem6
+    Private cTitle, cCatTree As String
+    Private cStartPrice, cBuyNow As Decimal
+    Private cStartTime As Date
+    Private cDuration As Byte
+
+    Public Property Title() As String
+        Get
+            Return cTitle
+        End Get
+        Set(ByVal value As String)
+            cTitle = value
+        End Set
+    End Property
+    Public Property StartPrice() As Decimal
+        Get
+            Return cStartPrice
+        End Get
+        Set(ByVal value As Decimal)
+            cStartPrice = value
+        End Set
+    End Property
+    Public Property BuyNow() As Decimal
+        Get
+            Return cBuyNow
+        End Get
+        Set(ByVal value As Decimal)
+            cBuyNow = value
+        End Set
+    End Property
+
+    Public Property StartTime() As Date
+        Get
+            Return cStartTime
+        End Get
+        Set(ByVal value As Date)
+            cStartTime = value
+        End Set
+    End Property
+    Public Property Duration() As Byte
+        Get
+            Return cDuration
+        End Get
+        Set(ByVal value As Byte)
+            cDuration = value
+        End Set
+    End Property
+    Public Property CatTree() As String
+        Get
+            Return cCatTree
+        End Get
+        Set(ByVal value As String)
+            cCatTree = value
+        End Set
+    End Property
+
+End Class

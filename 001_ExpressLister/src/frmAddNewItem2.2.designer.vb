@@ -1,0 +1,54 @@
+Partial Class frmAddNewItem2
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents PictureBox4 As System.Windows.Forms.PictureBox
+    Friend WithEvents btnLoadTemplate As System.Windows.Forms.Button
+    Friend WithEvents txtBidIncre As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents lblCatClassified As System.Windows.Forms.Label
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents chkSaveTemplate As System.Windows.Forms.CheckBox
+    Friend WithEvents txtDesc As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents btnLoadURL3 As System.Windows.Forms.Button
+    Friend WithEvents txtURL3 As System.Windows.Forms.TextBox
+    Friend WithEvents btnLoadURL2 As System.Windows.Forms.Button
+    Friend WithEvents txtURL2 As System.Windows.Forms.TextBox
+    Friend WithEvents btnLoadURL As System.Windows.Forms.Button
+    Friend WithEvents txtURL As System.Windows.Forms.TextBox
+    Friend WithEvents BitmapViewer3b As Aurigma.GraphicsMill.WinControls.BitmapViewer
+    Friend WithEvents BitmapViewer2b As Aurigma.GraphicsMill.WinControls.BitmapViewer
+    Friend WithEvents BitmapViewer1b As Aurigma.GraphicsMill.WinControls.BitmapViewer
+    Friend WithEvents BitmapViewer3 As Aurigma.GraphicsMill.WinControls.BitmapViewer
+    Friend WithEvents BitmapViewer2 As Aurigma.GraphicsMill.WinControls.BitmapViewer
+    Friend WithEvents BitmapViewer1 As Aurigma.GraphicsMill.WinControls.BitmapViewer
+    Friend WithEvents lblDelPic3 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lblDelPic2 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lblDelPic1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents btnDescBuilder As System.Windows.Forms.Button
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents LinkLabel7 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel6 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel5 As System.Windows.Forms.LinkLabel
+    Friend WithEvents chkAuto1Min As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBidNow As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAutoRelist As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents LinkLabel8 As System.Windows.Forms.LinkLabel
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents LinkLabel4 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel3 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel2 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents chkBold As System.Windows.Forms.CheckBox
+    Friend WithEvents chkHighlight As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCatSpecial As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFrontPage As System.Windows.Forms.CheckBox
+    Friend WithEvents btnBack As System.Windows.Forms.Button
+    Friend WithEvents btnOKNew As System.Windows.Forms.Button
+    Friend WithEvents btnFinish As System.Windows.Forms.Button
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmAddNewItem2
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnCancel2 As System.Windows.Forms.Button
+    Friend WithEvents btnQuickFinish As System.Windows.Forms.Button
+    Friend WithEvents btnSaveTemplate As System.Windows.Forms.Button
+    Friend WithEvents linkPrevious As System.Windows.Forms.LinkLabel
+    Friend WithEvents linkNextItem As System.Windows.Forms.LinkLabel
+    Friend WithEvents linkPrevious2 As System.Windows.Forms.LinkLabel
+    Friend WithEvents linkNext2 As System.Windows.Forms.LinkLabel
+    Friend WithEvents lblPic3 As System.Windows.Forms.Label
+    Friend WithEvents lblPic2 As System.Windows.Forms.Label
+    Friend WithEvents lblPic1 As System.Windows.Forms.Label
+    Friend WithEvents pbDownloadImg As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents cboPostageType As System.Windows.Forms.ComboBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents gboPostageByLoc As System.Windows.Forms.GroupBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents txtPostByLocVIC As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocNSW As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocACT As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocNT As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocWA As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocSA As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocTAS As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocQLD As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents gboServices As System.Windows.Forms.GroupBox
+    Friend WithEvents chkAPExpress As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAPRegular As System.Windows.Forms.CheckBox
+    Friend WithEvents gboWeightAndDimension As System.Windows.Forms.GroupBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents txtWidth As System.Windows.Forms.TextBox
+    Friend WithEvents lblWidth As System.Windows.Forms.Label
+End Class

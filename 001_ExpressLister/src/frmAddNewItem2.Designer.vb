@@ -1,0 +1,57 @@
+Partial Class frmAddNewItem2
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tabMyTabs As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents pnlStep1 As System.Windows.Forms.Panel
+    Friend WithEvents btnSelect As System.Windows.Forms.Button
+    Friend WithEvents txtPaymentIns As System.Windows.Forms.TextBox
+    Friend WithEvents gboPostToLoc As System.Windows.Forms.GroupBox
+    Friend WithEvents lblPostIns As System.Windows.Forms.Label
+    Friend WithEvents txtPostIns As System.Windows.Forms.TextBox
+    Friend WithEvents lblPaymentIns As System.Windows.Forms.Label
+    Friend WithEvents gboPayMethods As System.Windows.Forms.GroupBox
+    Friend WithEvents chkPersonalChe As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCredit As System.Windows.Forms.CheckBox
+    Friend WithEvents chkOther As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBankChe As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCOD As System.Windows.Forms.CheckBox
+    Friend WithEvents chkEscrow As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPaypal As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMoneyOrder As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCash As System.Windows.Forms.CheckBox
+    Friend WithEvents chkPaymate As System.Windows.Forms.CheckBox
+    Friend WithEvents chkBankDep As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFreePostage As System.Windows.Forms.CheckBox
+    Friend WithEvents txtPostage As System.Windows.Forms.TextBox
+    Friend WithEvents lblPostage As System.Windows.Forms.Label
+    Friend WithEvents txtReference As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents cbxDuration As System.Windows.Forms.ComboBox
+    Friend WithEvents lblDuration As System.Windows.Forms.Label
+    Friend WithEvents txtQty As System.Windows.Forms.TextBox
+    Friend WithEvents lblQty As System.Windows.Forms.Label
+    Friend WithEvents lblBidIncre As System.Windows.Forms.Label
+    Friend WithEvents txtBuyNow As System.Windows.Forms.TextBox
+    Friend WithEvents lblBuyNow As System.Windows.Forms.Label
+    Friend WithEvents txtStartPrice As System.Windows.Forms.TextBox
+    Friend WithEvents lblStartPrice As System.Windows.Forms.Label
+    Friend WithEvents chkBrandNew As System.Windows.Forms.CheckBox
+    Friend WithEvents lblSubTitle As System.Windows.Forms.Label
+    Friend WithEvents lblTitle As System.Windows.Forms.Label
+    Friend WithEvents lblCat As System.Windows.Forms.Label
+    Friend WithEvents tvCatV2 As System.Windows.Forms.TreeView
+    Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents btnNext As System.Windows.Forms.Button
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Public WithEvents txtSubTitle As System.Windows.Forms.TextBox
+    Public WithEvents txtTitle As System.Windows.Forms.TextBox
+    Public WithEvents cbxCat As System.Windows.Forms.ComboBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents ErrorProvider1 As System.Windows.Forms.ErrorProvider
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+End Class

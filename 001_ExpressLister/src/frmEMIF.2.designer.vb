@@ -1,0 +1,53 @@
+Partial Class frmEMIF
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents txtPostByLocNT As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocWA As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocSA As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocTAS As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocQLD As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocVIC As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocNSW As System.Windows.Forms.TextBox
+    Friend WithEvents txtPostByLocACT As System.Windows.Forms.TextBox
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents cboPostageType As System.Windows.Forms.ComboBox
+    Friend WithEvents gboFixedPostage As System.Windows.Forms.GroupBox
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents txtFixedPostage As System.Windows.Forms.TextBox
+    Friend WithEvents lblFixedPostage As System.Windows.Forms.Label
+    Friend WithEvents gboWeightAndDimension As System.Windows.Forms.GroupBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents txtWidth As System.Windows.Forms.TextBox
+    Friend WithEvents lblWidth As System.Windows.Forms.Label
+    Friend WithEvents txtHeight As System.Windows.Forms.TextBox
+    Friend WithEvents lblHeight As System.Windows.Forms.Label
+    Friend WithEvents txtLength As System.Windows.Forms.TextBox
+    Friend WithEvents lblLength As System.Windows.Forms.Label
+    Friend WithEvents cboWeight As System.Windows.Forms.ComboBox
+    Friend WithEvents lblWeight As System.Windows.Forms.Label
+    Friend WithEvents gboServices As System.Windows.Forms.GroupBox
+    Friend WithEvents chkAPExpress As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAPRegular As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents LinkLabel12 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel11 As System.Windows.Forms.LinkLabel
+    Friend WithEvents LinkLabel10 As System.Windows.Forms.LinkLabel
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmMainForm
+    Inherits System.Windows.Forms.Form
+
+End Class
