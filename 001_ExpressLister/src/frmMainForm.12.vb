@@ -7,15 +7,13 @@ Imports TreeViewDataAccess.TreeViewDataAccess
 Partial Public Class frmMainForm
     Inherits System.Windows.Forms.Form
 
-    Public Property GetCatV2 As Object
     'in the CartItemsToUpload count are available and causes the listing product loop to skip
 
-    Public Property IsCatV2ReadFromFileYet As Object
     Public Sub AutoUpdate_CheckCatVer2()
 
         Try
             Thread.Sleep(100)
-            Dim MySync As New ExpressLister.TorviVioWS_Stage.EL2
+            Dim MySync As New TorviVioWS_Stage.EL2
             Dim CatVer As Integer = 0
             Dim CatVer2 As Integer
             Dim R As DataRow

@@ -88,7 +88,7 @@ Partial Public Class frmMainForm
                 el.WriteToErrorLog("1. Start uploading at time:" & DateTime.Now.ToString, "", "")
                 'Upload all items
 
-                Dim UploadWS As New ExpressLister.TorviVioWS_Stage.EL2
+                Dim UploadWS As New TorviVioWS_Stage.EL2
                 Dim dsUploadItems As New DataSet("Upload List")
                 Dim detail As String = ""
                 Dim calUploadCount As Integer = 0

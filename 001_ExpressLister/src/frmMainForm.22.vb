@@ -270,7 +270,7 @@ Partial Class frmMainForm
         Dim ListerMajorVer, ListerMinorVer As Integer
         Dim UpdateMsg As String
         Dim bIsValidListerUser As Boolean
-        Dim myElInternet As ExpressLister.TorviVioWS_Stage.EL2 = New ExpressLister.TorviVioWS_Stage.EL2
+        Dim myElInternet As TorviVioWS_Stage.EL2 = New TorviVioWS_Stage.EL2
         Dim Updating As Boolean = False
 
 

@@ -234,11 +234,11 @@ Partial Public Class frmMainForm
     End Function
 
 
-    Public Property ItemMan() As clsItemManagement.ItemManager
+    Public Property ItemMan() As ItemManager
         Get
             Return im
         End Get
-        Set(ByVal value As clsItemManagement.ItemManager)
+        Set(ByVal value As ItemManager)
             im = value
         End Set
     End Property

@@ -12,10 +12,6 @@ Partial Public Class frmMainForm
 
     Private WithEvents frmWaiting As Form
 
-    Public Property GetCatV2
-
-    Public Property IsCatV2ReadFromFileYet
-
     ''' <summary>
     ''' Checks the server category version and, when needed, downloads and stores the new category
     ''' tree. It then flags the current user's items whose category numbers were remapped. The

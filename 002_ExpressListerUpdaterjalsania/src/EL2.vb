@@ -9,6 +9,8 @@ Imports System.Web.Services.Protocols
 Imports System.Xml.Serialization
 
 
+Namespace TorviVioWS_Stage
+
 Partial Public Class EL2
     Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
     
@@ -140,3 +142,5 @@ Partial Public Class EL2
     End Sub
     
 End Class
+
+End Namespace
