@@ -33,7 +33,7 @@ Public Class GetCatV2
             ' The category file is read on every call, and the tree view is not cleared, so
             ' calling this twice adds every node twice.
             Dim startUpPath As String = Application.StartupPath & "\CTV2.bin"
-            Dim xme As New XMLEncryptor("TorviVioTeam", "data%05")
+            Dim xme As New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
             dsData = xme.ReadEncryptedXML(startUpPath)
             Dim tn As TreeNode
             Dim ftn As TreeNode
@@ -96,7 +96,7 @@ Public Class GetCatV2
         Dim drNumOfRows As DataTable
         Try
             Dim startUpPath As String = Application.StartupPath & "\CTV2.bin"
-            Dim xme As New XMLEncryptor("TorviVioTeam", "data%05")
+            Dim xme As New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
             dsData = xme.ReadEncryptedXML(startUpPath)
             ' Take the copy of number of rows table and reset it..."
             drNumOfRows = dsData.Tables(0).Copy

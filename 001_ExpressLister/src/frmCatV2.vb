@@ -402,7 +402,7 @@ Public Class frmCatV2
         If dsCatV2 Is Nothing Then
             Dim sFileCatV2 As String = Application.StartupPath & "\CTV2.bin"
 
-            Dim xmlCatV2 As XMLEncryptor = New XMLEncryptor("YOUR_ENCRYPTION_NAME", "YOUR_ENCRYPTION_PASSWORD")
+            Dim xmlCatV2 As XMLEncryptor = New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
             dsCatV2 = New DataSet
             dsCatV2 = xmlCatV2.ReadEncryptedXML(sFileCatV2)
 

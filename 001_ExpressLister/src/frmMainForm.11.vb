@@ -179,7 +179,7 @@ Partial Public Class frmMainForm
                 ' dsCatV2 for later ones.
                 If dsCatV2 Is Nothing Then
                     Dim fpath As String = Application.StartupPath + "\CTV2.bin"
-                    Dim encryptor As New XMLEncryptor("YOUR_ENCRYPTION_KEY", "YOUR_ENCRYPTION_SALT")
+                    Dim encryptor As New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
                     dsCatV2 = encryptor.ReadEncryptedXML(fpath)
                 End If
                 Dim strCatID As String = ""

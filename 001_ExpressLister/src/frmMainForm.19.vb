@@ -93,7 +93,7 @@ Partial Public Class frmMainForm
                 ' Category data is re-read from the encrypted CTV2.bin only when dsCatV2 is
                 ' already set.
                 path3 = Application.StartupPath & "\CTV2.bin"
-                encryptor3 = New XMLEncryptor("PLACEHOLDER_KEY", "PLACEHOLDER_PASSWORD")
+                encryptor3 = New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
                 dsCatV2 = encryptor3.ReadEncryptedXML(path3)
             End If
             ''-- edit multiple selected rows.

@@ -513,7 +513,7 @@ Partial Public Class frmMainForm
         If dsCatV2 Is Nothing Then
             Dim XMLP As String = Application.StartupPath & "\CTV2.bin"
             Dim xENC As XMLEncryptor
-            xENC = New XMLEncryptor("XML_KEY_PLACEHOLDER", "XML_SALT_PLACEHOLDER")
+            xENC = New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
             dsCatV2 = xENC.ReadEncryptedXML(XMLP)
         End If
         For Each dr As DataRow In dsCatV2.Tables(0).Rows
@@ -532,7 +532,7 @@ Partial Public Class frmMainForm
         If dsCatV2 Is Nothing Then
             Dim XMLP As String = Application.StartupPath & "\CTV2.bin"
             Dim xENC As XMLEncryptor
-            xENC = New XMLEncryptor("XML_KEY_PLACEHOLDER", "XML_SALT_PLACEHOLDER")
+            xENC = New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
             dsCatV2 = xENC.ReadEncryptedXML(XMLP)
         End If
         For Each dr As DataRow In dsCatV2.Tables(0).Rows

@@ -514,7 +514,7 @@ Partial Class frmMainForm
             Try
                 Dim tempFile As String = Application.StartupPath & "\sys_temp.bin"
                 Dim xml As XMLEncryptor
-                xml = New XMLEncryptor("<encryption-key>", "<encryption-iv>")
+                xml = New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_SALT")
                 xml.WriteEncryptedXML(im.GetItemMan, tempFile)
                 im.GetItemMan = xml.ReadEncryptedXML(tempFile)
 

@@ -343,7 +343,7 @@ Partial Public Class frmMainForm
             If dsCatV2 Is Nothing Then
                 'Load the catv2 file      
                 Dim FilePath As String = Application.StartupPath & "\CTV2.bin"
-                Dim xmlE As New XMLEncryptor("KEY_CONTAINER_PLACEHOLDER", "KEY_PASSWORD_PLACEHOLDER")
+                Dim xmlE As New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
 
                 dsCatV2 = xmlE.ReadEncryptedXML(FilePath)
             End If
@@ -373,7 +373,7 @@ Partial Public Class frmMainForm
             If dsCatV2 IsNot Nothing Then
                 'Load the catv2 file      
                 Dim FilePath As String = Application.StartupPath & "\CTV2.bin"
-                Dim xmlE As New XMLEncryptor("KEY_CONTAINER_PLACEHOLDER", "KEY_PASSWORD_PLACEHOLDER")
+                Dim xmlE As New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
 
                 dsCatV2 = xmlE.ReadEncryptedXML(FilePath)
             End If
