@@ -982,7 +982,7 @@ Public Class ItemManager
         Try
             For Each dt As DataTable In dsItemMan.Tables
                 If dt.TableName.EndsWith(MyLogin.GetUserName) Then
-                    If dt.TableName <> "tbl_LastCat_" + MyLogin.GetUserName And dt.TableName <> "CatVer_" + MyLogin.GetUserName And dt.TableName <> "AutoUpdate_" + MyLogin.GetUserName And dt.TableName <> "tbl_ActivityLog_" + MyLogin.GetUserName And dt.TableName <> "tbl_ItemDetails_" + MyLogin.GetUserName Then
+                    If dt.TableName <> "tbl_LastCat_" + MyLogin.GetUserName And dt.TableName <> "CatVer_" + MyLogin.GetUserName And dt.TableName <> "AutoUpdate_" + MyLogin.GetUserName And dt.TableName <> "tbl_ActivityLog_" + MyLogin.GetUserName And dt.TableName <> "tbl_ItemDetails_" + MyLogin.GetUserName And dt.TableName <> "tbl_ListTillSold_" + MyLogin.GetUserName Then
                         Dim aRow As DataRow
                         For Each aRow In dt.Rows
                             If ItemID = aRow("ItemID") Then

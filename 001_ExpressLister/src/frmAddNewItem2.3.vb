@@ -355,6 +355,8 @@ Partial Public Class frmAddNewItem2
                 NewRow("SellingFormat") = itm.SellingFormat
                 NewRow("DateModified") = itm.DateModified
                 ItemListTable.Rows.Add(NewRow)
+                ' The description itself is kept in the user's Details.xml.
+                frmMainForm.ItemMan.UpdateDescSingleItem(CStr(itm.ItemID), itm.Detail, frmMainForm.Login)
 
                 frmMainForm.RefreshDataGridView(strOA)
                 ' Runs after the refresh, since rebinding the grid can restore columns that should
@@ -637,7 +639,8 @@ Partial Public Class frmAddNewItem2
                 Return 381
             End If
 
-            If CheckBuyNow(strCatNum) Then
+            'a BuyNow category needs a BuyNow price
+            If CheckBuyNow(strCatNum) And txtBuyNow.Text.Length <= 0 Then
                 Return 382
             End If
 

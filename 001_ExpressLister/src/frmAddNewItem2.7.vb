@@ -218,7 +218,7 @@ Partial Public Class frmAddNewItem2
 
     End Sub
 
-    Private Sub frmAddNewItem2_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmAddNewItem2_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Try
 
             ' Previous and Next links are hidden outside edit mode, and a new item starts with the

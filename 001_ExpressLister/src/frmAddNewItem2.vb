@@ -164,7 +164,7 @@ Partial Public Class frmAddNewItem2
         ' The set is loaded only once; later calls reuse it while dsCatV2 is set.
         If dsCatV2 Is Nothing Then
             Dim strCTV2File As String = System.Windows.Forms.Application.StartupPath & "\" & "CTV2.bin"
-            Dim xmlEncryption As New XMLEncryptor("KEY_PLACEHOLDER", "PASSWORD_PLACEHOLDER")
+            Dim xmlEncryption As New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
             dsCatV2 = New DataSet
             ' The empty DataSet created above is replaced by the one this call returns.
             dsCatV2 = xmlEncryption.ReadEncryptedXML(strCTV2File)

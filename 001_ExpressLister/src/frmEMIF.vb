@@ -741,7 +741,7 @@ Partial Public Class frmEMIF
         If (dsCatV2 Is Nothing) Then
             ' CTV2.bin is read from the application's startup folder.
             stFileSave = Application.StartupPath & "\CTV2.bin"
-            oXMLEncryptor = New XMLEncryptor("YOUR_ENCRYPTION_PASSWORD", "YOUR_ENCRYPTION_SALT")
+            oXMLEncryptor = New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_PASSWORD")
             dsCatV2 = New DataSet
             dsCatV2 = oXMLEncryptor.ReadEncryptedXML(stFileSave)
         End If

@@ -326,7 +326,10 @@ Partial Public Class frmMainForm
     End Sub
 
     Sub ChangeDGVDataSource()
-        Me.dgOverView.DataSource = ""
+        ' Nothing unbinds the grid (a string is no list: the grid throws on ""), and the columns
+        ' are cleared so that FormatDGVView does not add its columns a second time.
+        Me.dgOverView.DataSource = Nothing
+        Me.dgOverView.Columns.Clear()
         FormatDGVView()
     End Sub
 

@@ -352,7 +352,7 @@ Partial Public Class frmMainForm
 
                 ' Uploading starts only when no listing was flagged. Flagged items must be
                 ' recategorised first.
-                thdUpload = New Thread(AddressOf StartUploadingWithCompressedData)
+                thdUpload = New Thread(AddressOf StartUploading)
                 thdUpload.Start()
 
                 HasCatUpdate = False

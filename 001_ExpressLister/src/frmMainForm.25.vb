@@ -162,32 +162,95 @@ Partial Public Class frmMainForm
     Private Sub AllItemsToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' ExportCSV runs only when the options dialog closes with OK.
         If My.Forms.frmExportCSV.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            ExportCSV()
+            ExportCSV(True)
         End If
     End Sub
 
     Private Sub SelectedItemsToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If My.Forms.frmExportCSV.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ExportCSV()
+            ExportCSV(False)
         End If
     End Sub
 
     Private Sub AllItemsToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If My.Forms.frmExportCSV.ShowDialog = Windows.Forms.DialogResult.OK Then
-            ExportCSV()
+            ExportCSV(True)
         End If
     End Sub
 
     Private Sub SelectedItemsToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If My.Forms.frmExportCSV.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            ExportCSV()
+            ExportCSV(False)
         End If
     End Sub
 
 #Region "Export to CSV"
 
-    Public Sub ExportCSV()
+    Public Sub ExportCSV(ByVal all As Boolean)
+        Try
+            If dgOverView.DataSource Is Nothing Then Exit Sub
+            Dim dtSource As DataTable = im.GetItemMan.Tables(dgOverView.DataSource.ToString)
+            If dtSource Is Nothing Then Exit Sub
+            If Not all And dgOverView.SelectedRows.Count <= 0 Then
+                MsgBox("Please select item to export!", MsgBoxStyle.Information, "Express Lister")
+                Exit Sub
+            End If
+            SaveFileDialog1.FileName = ""
+            SaveFileDialog1.Filter = "CSV files (*.csv)|*.csv"
+            If SaveFileDialog1.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
+            Dim sPath As String = SaveFileDialog1.FileName
+            If Not sPath.EndsWith(".csv") Then sPath = sPath & ".csv"
 
+            ' The fields ticked in frmExportCSV, in the order of its list.
+            Dim alFields As ArrayList = frmExportCSV.CheckedFields
+            Dim sUserPath As String = Application.StartupPath & "\UserDat\" & MyLogin.GetUserName
+            Dim dsDetails As New DataSet
+            dsDetails.ReadXml(sUserPath & "\Details.xml", XmlReadMode.ReadSchema)
+            Dim dsVShop As DataSet = Nothing
+            If IO.File.Exists(sUserPath & "\vshop\vShop.xml") Then
+                dsVShop = New DataSet
+                dsVShop.ReadXml(sUserPath & "\vshop\vShop.xml", XmlReadMode.ReadSchema)
+            End If
+            Dim dtPostage As DataTable = im.GetItemMan.Tables("tbl_ItemDetails_" & MyLogin.GetUserName)
+
+            Dim sw As New IO.StreamWriter(sPath, False, System.Text.Encoding.UTF8)
+            Dim sLine As String = ""
+            For Each sField As String In alFields
+                If sLine <> "" Then sLine &= ","
+                sLine &= CSVField(sField)
+            Next
+            sw.WriteLine(sLine)
+
+            For Each dr As DataRow In GetRowsToExport(dtSource, all)
+                Dim sDetail As String = ""
+                Dim drFound() As DataRow = dsDetails.Tables(0).Select("ItemID = " & dr("ItemID"))
+                If drFound.Length > 0 Then sDetail = drFound(0)("Detail").ToString
+                Dim drPostage As DataRow = Nothing
+                If Not dtPostage Is Nothing Then
+                    drFound = dtPostage.Select("ItemID = " & dr("ItemID"))
+                    If drFound.Length > 0 Then drPostage = drFound(0)
+                End If
+                Dim sVShopCat As String = ""
+                If Not dsVShop Is Nothing Then
+                    For Each dtVShop As DataTable In dsVShop.Tables
+                        drFound = dtVShop.Select("ItemID = " & dr("ItemID"))
+                        If drFound.Length > 0 Then sVShopCat = drFound(0)("vShopCatTree").ToString
+                    Next
+                End If
+
+                sLine = ""
+                For Each sField As String In alFields
+                    If sLine <> "" Then sLine &= ","
+                    sLine &= CSVField(GetCSVValue(sField, dr, sDetail, drPostage, sVShopCat))
+                Next
+                sw.WriteLine(sLine)
+            Next
+            sw.Close()
+
+            MsgBox("Export complete!", MsgBoxStyle.Information, "Express Lister")
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
+        End Try
     End Sub
 
 #End Region

@@ -1,0 +1,50 @@
+' The program's start: login through the service's sign-in, the user's data store and main window.
+<Collection("Service")>
+Public Class StartTests
+    Private ReadOnly fx As ServiceFixture
+
+    Public Sub New(ByVal fx As ServiceFixture)
+        Me.fx = fx
+    End Sub
+
+    <Fact>
+    Public Sub NewUserLogsInAndGetsTreeGridAndSavedData()
+        App.Reset()
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "demo123")
+                   Assert.True(main.Login.IsAuthorised)
+                   Assert.Equal("My Items", main.tvItemMan.Nodes(0).Text)
+                   Assert.Equal("tbl_OA_demo", main.dgOverView.DataSource.ToString)
+                   Assert.Contains("Update complete!", Ui.Messages)
+               End Sub)
+        Dim ds As DataSet = New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_SALT").ReadEncryptedXML(Path.Combine(App.Folder, "sys.bin"))
+        Assert.Equal("demo", ds.Tables("tbl_Users").Rows(0)("UN"))
+        Assert.Equal(New Login().GetHashedPassword("demo123"), ds.Tables("tbl_Users").Rows(0)("PWD"))
+        Assert.NotNull(ds.Tables("tbl_OA_demo"))
+        Assert.True(File.Exists(Path.Combine(App.Folder, "UserDat", "demo", "Details.xml")))
+        Assert.True(File.Exists(Path.Combine(App.Folder, "CTV2.bin")))
+    End Sub
+
+    <Fact>
+    Public Sub WrongPasswordIsRefused()
+        App.Reset()
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "wrong")
+                   Assert.False(main.Login.IsAuthorised)
+                   Assert.Contains("The user name or password is incorrect. Please try again.", Ui.Messages)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SavedDataIsReadBackByANewItemManager()
+        App.Reset()
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "demo123")
+                   main.ItemMan.GetItemMan.Tables("tbl_LastCat_demo").Rows.Add("Books-->Books>>Fiction")
+                   main.SaveData()
+                   Dim im As New ItemManager("")
+                   Assert.Equal("Books-->Books>>Fiction", im.GetItemMan.Tables("tbl_LastCat_demo").Rows(0)("CatName"))
+               End Sub)
+    End Sub
+
+End Class
