@@ -57,7 +57,7 @@ Partial Public Class frmAddNewItem2
     ''' The wait form is shown while the category picker is open as a modal dialog and hidden when
     ''' it returns.
     ''' </summary>
-    Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSelect.Click
 
         ' Remove infinate loop when Save Profile button is clicked.
         If frmWait.Visible = False Then
@@ -73,7 +73,7 @@ Partial Public Class frmAddNewItem2
 
     End Sub
 
-    Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
 
         tabMyTabs.SelectTab(1)
 
@@ -244,7 +244,7 @@ Partial Public Class frmAddNewItem2
 
     End Sub
 
-    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
 
         Try
 
@@ -257,7 +257,7 @@ Partial Public Class frmAddNewItem2
 
     End Sub
 
-    Private Sub btnCancel2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCancel2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel2.Click
 
         Try
 
@@ -270,7 +270,7 @@ Partial Public Class frmAddNewItem2
 
     End Sub
 
-    Private Sub btnBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnBack_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBack.Click
 
         tabMyTabs.SelectTab(0)
 
@@ -280,7 +280,7 @@ Partial Public Class frmAddNewItem2
     ''' Adds a new item and keeps the form open for the next one. Nothing happens while the form is
     ''' editing an existing item.
     ''' </summary>
-    Private Sub btnOKNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnOKNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOKNew.Click
         Try
             Dim rw As Integer
 
@@ -831,7 +831,7 @@ Partial Public Class frmAddNewItem2
 
     End Function
 
-    Private Sub btnFinish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnFinish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFinish.Click
 
         Try
 

@@ -147,7 +147,7 @@ Partial Public Class frmAddNewItem2
     ''' <summary>
     ''' DoEvents lets the bar repaint while the download runs on the UI thread.
     ''' </summary>
-    Public Sub UpdatePBDownloadImage(ByVal PercentDownloaded As Integer)
+    Public Sub UpdatePBDownloadImage(ByVal PercentDownloaded As Integer) Handles Me.DownloadURLImage
         Try
             pbDownloadImg.Value = PercentDownloaded
             Application.DoEvents()

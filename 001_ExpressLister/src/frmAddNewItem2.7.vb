@@ -554,15 +554,15 @@ Partial Public Class frmAddNewItem2
         End Try
     End Sub
 
-    Private Sub lblPic1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblPic1.Click
+    Private Sub lblPic1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblPic1.Click, BitmapViewer1.Click
         LoadPic1()
     End Sub
 
-    Private Sub lblPic2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblPic2.Click
+    Private Sub lblPic2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblPic2.Click, BitmapViewer2.Click
         LoadPic2()
     End Sub
 
-    Private Sub lblPic3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblPic3.Click
+    Private Sub lblPic3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lblPic3.Click, BitmapViewer3.Click
         LoadPic3()
     End Sub
 

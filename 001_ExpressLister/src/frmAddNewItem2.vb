@@ -44,7 +44,7 @@ Partial Public Class frmAddNewItem2
         End Set
     End Property
 
-    Private Sub frmAddNewItem2_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmAddNewItem2_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             ClearFormData()
             cGetPic1FileName = ""
@@ -60,7 +60,7 @@ Partial Public Class frmAddNewItem2
         End Try
     End Sub
 
-    Private Sub frmAddNewItem2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmAddNewItem2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         CountDescChange = 0
     End Sub
 

@@ -5,7 +5,7 @@ Partial Public Class frmEMIF
     Friend WithEvents rdoAutoRelist As System.Windows.Forms.RadioButton
     Friend WithEvents rdoListTillSold As System.Windows.Forms.RadioButton
 
-    Private Sub frmEMIF_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmEMIF_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' The wait window is hidden so it does not stay on screen after this form closes.
         If frmWait.Visible = True Then
             frmWait.Visible = False
@@ -19,7 +19,7 @@ Partial Public Class frmEMIF
         Me.Dispose()
     End Sub
 
-    Private Sub frmEMIF_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmEMIF_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim i As Integer
         Dim stCat As Object
 

@@ -94,7 +94,7 @@ Partial Public Class frmMainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub NewItemToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewItemToolStripMenuItem1.Click
+    Private Sub NewItemToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewItemToolStripMenuItem1.Click, btnAddItem.Click
         frmAddNewItem2.Text = "Create New Item"
         frmAddNewItem2.IsEditMode = False
         frmAddNewItem2.ShowDialog(Me)
@@ -133,7 +133,7 @@ Partial Public Class frmMainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub ChooseABrowserToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChooseABrowserToolStripMenuItem1.Click
+    Private Sub ChooseABrowserToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChooseABrowserToolStripMenuItem1.Click, ChooseABrowserToolStripMenuItem.Click
         Dim strBrowser As String
         Try
             If Me.dgOverView.SelectedRows.Count <= 0 Then
@@ -161,7 +161,7 @@ Partial Public Class frmMainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub AddToUploadListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddToUploadListToolStripMenuItem.Click
+    Private Sub AddToUploadListToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddToUploadListToolStripMenuItem.Click, btnAddToUpload.Click
         AddToUploadList()
     End Sub
     ''' <summary>
@@ -211,7 +211,7 @@ Partial Public Class frmMainForm
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub DeleteToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem1.Click
+    Private Sub DeleteToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem1.Click, DeleteToolStripMenuItem4.Click, DeleteToolStripMenuItem5.Click, DeleteToolStripMenuItem6.Click
         Try
             ' This guard is needed because DataSource.ToString is called below and in
             ' RemoveItemsToRecycle.

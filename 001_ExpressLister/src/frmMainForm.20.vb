@@ -93,14 +93,14 @@ Partial Public Class frmMainForm
     End Sub
 
     Private Sub NewToolStripButton_Click(ByVal sender As System.Object, _
-               ByVal e As System.EventArgs)
+               ByVal e As System.EventArgs) Handles NewToolStripButton.Click
         frmAddNewItem2.Text = "Create New Item"
         frmAddNewItem2.IsEditMode = False
         frmAddNewItem2.ShowDialog(Me)
     End Sub
 
     Private Sub InternetExplorerToolStripMenuItem1_Click(ByVal sender As System.Object, _
-               ByVal e As System.EventArgs)
+               ByVal e As System.EventArgs) Handles btnInternetExplorer.Click
         If dgOverView.SelectedRows.Count <= 0 Then
             MsgBox("Please select an item to preview!", MsgBoxStyle.Information, "Express Lister")
             Exit Sub
@@ -110,7 +110,7 @@ Partial Public Class frmMainForm
     End Sub
 
     Private Sub FirefoxToolStripMenuItem2_Click(ByVal sender As System.Object, _
-                ByVal e As System.EventArgs)
+                ByVal e As System.EventArgs) Handles FirefoxToolStripMenuItem.Click
         If dgOverView.SelectedRows.Count <= 0 Then
             MsgBox("Please select an item to preview!", MsgBoxStyle.Information, "Express Lister")
             Exit Sub
@@ -120,7 +120,7 @@ Partial Public Class frmMainForm
     End Sub
 
     Private Sub CopyToolStripButton_Click(ByVal sender As System.Object, _
-                                          ByVal e As System.EventArgs)
+                                          ByVal e As System.EventArgs) Handles CopyToolStripButton.Click
         If dgOverView.SelectedRows.Count <= 0 Then
             Exit Sub
         Else
@@ -141,7 +141,7 @@ Partial Public Class frmMainForm
     End Sub
 
     Private Sub CutToolStripButton_Click(ByVal sender As System.Object, _
-               ByVal e As System.EventArgs)
+               ByVal e As System.EventArgs) Handles CutToolStripButton.Click
         If dgOverView.SelectedRows.Count <= 0 Then
             Exit Sub
         Else
@@ -160,7 +160,7 @@ Partial Public Class frmMainForm
     End Sub
 
     Private Sub PasteToolStripButton_Click(ByVal sender As System.Object, _
-               ByVal e As System.EventArgs)
+               ByVal e As System.EventArgs) Handles PasteToolStripButton.Click
         Try
             If Not dgOverView.DataSource Is Nothing Then
                 PasteItems()

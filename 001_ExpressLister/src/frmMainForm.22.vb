@@ -499,7 +499,7 @@ Partial Class frmMainForm
         End Try
     End Function
 
-    Private Sub SaveToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub SaveToolStripButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveToolStripButton.Click
         SaveData()
     End Sub
 
@@ -583,7 +583,7 @@ Partial Class frmMainForm
         End Try
     End Sub
 
-    Private Sub LatestNewsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LatestNewsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LatestNewsToolStripMenuItem.Click
         Try
             Dim pViewItemlive As New Process()
             pViewItemlive.StartInfo = New ProcessStartInfo("iexplore")

@@ -18,7 +18,7 @@ Partial Public Class frmMainForm
         End Set
     End Property
 
-    Private Sub ExpressListerFAQsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExpressListerFAQsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExpressListerFAQsToolStripMenuItem.Click
         Try
             Dim p As New Process()
             p.StartInfo = New ProcessStartInfo("iexplore")
@@ -28,7 +28,7 @@ Partial Public Class frmMainForm
         End Try
     End Sub
 
-    Private Sub ContactTorvivioToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ContactTorvivioToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ContactTorvivioToolStripMenuItem1.Click
         Try
             Dim p As New Process()
             p.StartInfo = New ProcessStartInfo("iexplore")
@@ -38,7 +38,7 @@ Partial Public Class frmMainForm
         End Try
     End Sub
 
-    Private Sub EditIToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EditIToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditIToolStripMenuItem.Click
         Try
             ' Editing needs exactly one selected row. Zero or several rows end here with a
             ' message.
@@ -74,7 +74,7 @@ Partial Public Class frmMainForm
         End Try
     End Sub
 
-    Private Sub tsbScheduleStartStime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsbScheduleStartStime_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbScheduleStartTime.Click
         ShowSchedule()
     End Sub
     Public Sub ShowSchedule()
@@ -84,7 +84,7 @@ Partial Public Class frmMainForm
 
         End Try
     End Sub
-    Private Sub DuplicateItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DuplicateItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DuplicateItemsToolStripMenuItem.Click
         Try
             My.Forms.frmDuplicateItem.ShowDialog(Me)
         Catch ex As Exception
@@ -92,7 +92,7 @@ Partial Public Class frmMainForm
         End Try
     End Sub
 
-    Private Sub DuplicateItemsToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DuplicateItemsToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DuplicateItemsToolStripMenuItem1.Click
         Try
             My.Forms.frmDuplicateItem.ShowDialog(Me)
         Catch ex As Exception
@@ -100,7 +100,7 @@ Partial Public Class frmMainForm
         End Try
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         Try
             MapeBayCat(MyLogin, im)
         Catch ex As Exception
@@ -156,7 +156,7 @@ Partial Public Class frmMainForm
         End Try
     End Sub
 
-    Private Sub VShopManagerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub VShopManagerToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VShopManagerToolStripMenuItem.Click
         Try
             My.Forms.frmVShopManager.ShowDialog(Me)
         Catch ex As Exception

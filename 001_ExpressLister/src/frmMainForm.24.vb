@@ -452,7 +452,7 @@ Partial Public Class frmMainForm
             MsgBox(ex.Message)
         End Try
     End Sub
-    Private Sub SellingItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SellingItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SellingItemsToolStripMenuItem.Click
 
         Try
             Call frmWait.Show()
@@ -473,7 +473,7 @@ Partial Public Class frmMainForm
         End Try
 
     End Sub
-    Private Sub SoldItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SoldItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SoldItemsToolStripMenuItem.Click
 
         Try
             Call frmWait.Show()

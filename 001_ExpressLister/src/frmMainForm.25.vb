@@ -29,7 +29,7 @@ Partial Public Class frmMainForm
 
 #Region "Download Items"
 
-    Private Sub ByItemIDToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ByItemIDToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ByItemIDToolStripMenuItem.Click
         Try
             sItemArray = InputBox("Please enter item ID", "Download Item by Item ID")
             ' InputBox returns "" both on Cancel and on empty input, and both end here.
@@ -50,7 +50,7 @@ Partial Public Class frmMainForm
     End Sub
 
 
-    Private Sub UnsoldItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub UnsoldItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnsoldItemsToolStripMenuItem.Click
         Try
 
 
@@ -78,7 +78,7 @@ Partial Public Class frmMainForm
 
 #End Region
 
-    Private Sub ReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportToolStripMenuItem.Click
         Try
             My.Forms.frmReportOptions.ShowDialog(Me)
         Catch ex As Exception
@@ -86,7 +86,7 @@ Partial Public Class frmMainForm
         End Try
     End Sub
 
-    Private Sub AllItemsToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AllItemsToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllItemsToolStripMenuItem4.Click
         Dim sPath As String
         If dgOverView.DataSource Is Nothing Then
         Else
@@ -104,7 +104,7 @@ Partial Public Class frmMainForm
 
     End Sub
 
-    Private Sub SelectedItemsToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectedItemsToolStripMenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedItemsToolStripMenuItem4.Click
         Dim sPath As String
         If dgOverView.DataSource Is Nothing Then
         Else
@@ -125,7 +125,7 @@ Partial Public Class frmMainForm
     End Sub
 
 
-    Private Sub SelectedItemsToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectedItemsToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedItemsToolStripMenuItem6.Click
         Dim sPath As String
         If dgOverView.DataSource Is Nothing Then
         Else
@@ -144,7 +144,7 @@ Partial Public Class frmMainForm
         End If
     End Sub
 
-    Private Sub AllItemsToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AllItemsToolStripMenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllItemsToolStripMenuItem6.Click
         Dim sPath As String
         If dgOverView.DataSource Is Nothing Then
         Else
@@ -159,26 +159,26 @@ Partial Public Class frmMainForm
         End If
     End Sub
 
-    Private Sub AllItemsToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AllItemsToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllItemsToolStripMenuItem7.Click
         ' ExportCSV runs only when the options dialog closes with OK.
         If My.Forms.frmExportCSV.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ExportCSV(True)
         End If
     End Sub
 
-    Private Sub SelectedItemsToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectedItemsToolStripMenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedItemsToolStripMenuItem7.Click
         If My.Forms.frmExportCSV.ShowDialog = Windows.Forms.DialogResult.OK Then
             ExportCSV(False)
         End If
     End Sub
 
-    Private Sub AllItemsToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub AllItemsToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllItemsToolStripMenuItem5.Click
         If My.Forms.frmExportCSV.ShowDialog = Windows.Forms.DialogResult.OK Then
             ExportCSV(True)
         End If
     End Sub
 
-    Private Sub SelectedItemsToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelectedItemsToolStripMenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectedItemsToolStripMenuItem5.Click
         If My.Forms.frmExportCSV.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ExportCSV(False)
         End If
@@ -254,7 +254,7 @@ Partial Public Class frmMainForm
     End Sub
 
 #End Region
-    Private Sub ChangePasswordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ChangePasswordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangePasswordToolStripMenuItem.Click
         Dim frmChangePassword As New frmChangePassword
         frmChangePassword.ShowDialog(Me)
     End Sub
@@ -262,7 +262,7 @@ Partial Public Class frmMainForm
 #Region "Misc"
 
 
-    Private Sub EntireDatabaseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EntireDatabaseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EntireDatabaseToolStripMenuItem.Click
 
 
         Try
@@ -366,7 +366,7 @@ Partial Public Class frmMainForm
         End Try
     End Sub
 
-    Private Sub EntireDatabaseToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub EntireDatabaseToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EntireDatabaseToolStripMenuItem1.Click
         Try
 
             SaveFileDialog1.FileName = ""
@@ -390,7 +390,7 @@ Partial Public Class frmMainForm
 
 #Region "Private Subs"
 
-    Private Sub ImageMissingItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ImageMissingItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ImageMissingItemsToolStripMenuItem.Click
         ShowMissingImgItem()
     End Sub
 
