@@ -139,6 +139,7 @@ Public Class ItemManager
                         myTable.Rows.RemoveAt(ColID)
                         If FileIO.FileSystem.DirectoryExists(myPic) Then
                             Try
+                                FileIO.FileSystem.DeleteDirectory(myPic, FileIO.DeleteDirectoryOption.DeleteAllContents)
                             Catch ex As Exception
 
                             End Try
@@ -896,14 +897,13 @@ Public Class ItemManager
     ''' <summary>
     ''' Returns the first table, in dataset order, that holds the item, skipping the user's tbl_OA_
     ''' and postage tables. Returns Nothing when the item is only in tbl_OA_ or nowhere. The recycle
-    ''' bin and list-till-sold tables are searched too, so an ID in several tables gives whichever
-    ''' comes first.
+    ''' bin is searched too; the list-till-sold table, which holds only ItemIDs, is not.
     ''' </summary>
     Public Function FindItem(ByVal anItem As Item, ByVal Login As Login) As String
         Dim mydtString As String = "tbl_OA" + "_" + Login.GetUserName
         For Each dt As DataTable In dsItemMan.Tables
             If dt.TableName.EndsWith(Login.GetUserName) Then
-                If dt.TableName <> "tbl_LastCat_" + Login.GetUserName And dt.TableName <> "CatVer_" + Login.GetUserName And dt.TableName <> "AutoUpdate_" + Login.GetUserName And dt.TableName <> "tbl_ActivityLog_" + Login.GetUserName And dt.TableName <> "tbl_ItemDetails_" + Login.GetUserName Then
+                If dt.TableName <> "tbl_LastCat_" + Login.GetUserName And dt.TableName <> "CatVer_" + Login.GetUserName And dt.TableName <> "AutoUpdate_" + Login.GetUserName And dt.TableName <> "tbl_ActivityLog_" + Login.GetUserName And dt.TableName <> "tbl_ListTillSold_" + Login.GetUserName And dt.TableName <> "tbl_ItemDetails_" + Login.GetUserName Then
                     Dim aRow As DataRow
                     For Each aRow In dt.Rows
                         If anItem.ItemID = aRow("ItemID") And dt.TableName <> mydtString Then
@@ -922,7 +922,7 @@ Public Class ItemManager
     Public Function FindItem(ByVal ItemID As String, ByVal Login As Login) As String
         For Each dt As DataTable In dsItemMan.Tables
             If dt.TableName.EndsWith(Login.GetUserName) Then
-                If dt.TableName <> "tbl_LastCat_" + Login.GetUserName And dt.TableName <> "CatVer_" + Login.GetUserName And dt.TableName <> "AutoUpdate_" + Login.GetUserName And dt.TableName <> "tbl_ActivityLog_" + Login.GetUserName And dt.TableName <> "tbl_ItemDetails_" + Login.GetUserName Then
+                If dt.TableName <> "tbl_LastCat_" + Login.GetUserName And dt.TableName <> "CatVer_" + Login.GetUserName And dt.TableName <> "AutoUpdate_" + Login.GetUserName And dt.TableName <> "tbl_ActivityLog_" + Login.GetUserName And dt.TableName <> "tbl_ListTillSold_" + Login.GetUserName And dt.TableName <> "tbl_ItemDetails_" + Login.GetUserName Then
                     Dim aRow As DataRow
                     For Each aRow In dt.Rows
                         If ItemID = aRow("ItemID") Then

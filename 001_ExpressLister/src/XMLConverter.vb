@@ -125,6 +125,9 @@ Public Class XMLConverter
     ''' Returns 0 on success and 1 on any failure.
     ''' </summary>
     Public Function DownloadCompressedCatV2() As Integer
+        ' The main window's flag; frmMainForm on this worker thread would be that thread's own new
+        ' default instance, not the window the user sees.
+        Dim fMain As frmMainForm = Application.OpenForms.OfType(Of frmMainForm)().FirstOrDefault()
         Try
             Dim filePathTemp As String = Application.StartupPath + "\CTV2Temp.xml"
             If System.IO.File.Exists(filePathTemp) = True Then
@@ -148,8 +151,8 @@ Public Class XMLConverter
             Dim catDs As New DataSet
             catDs.ReadXml(New StringReader(System.Text.Encoding.ASCII.GetString(decompressed)))
             ' The flag is raised while the temp file and encrypted copy are being written and
-            ' cleared once both are done.
-            frmMainForm.IsWritingToFile = True
+            ' cleared once both are done, or on an error.
+            If fMain IsNot Nothing Then fMain.IsWritingToFile = True
             catDs.WriteXml(filePathTemp, XmlWriteMode.WriteSchema)
             Dim writer As New StreamWriter(filePathTemp)
             catDs.WriteXml(writer, XmlWriteMode.WriteSchema)
@@ -165,9 +168,10 @@ Public Class XMLConverter
                 System.IO.File.Delete(sourcePath)
             End If
 
-            frmMainForm.IsWritingToFile = False
+            If fMain IsNot Nothing Then fMain.IsWritingToFile = False
             Return 0
         Catch ex As Exception
+            If fMain IsNot Nothing Then fMain.IsWritingToFile = False
             Dim sourcePath As String = Application.StartupPath + "\CTV2Temp.xml"
             If System.IO.File.Exists(sourcePath) = True Then
                 System.IO.File.Delete(sourcePath)

@@ -499,9 +499,9 @@ Partial Public Class frmAddNewItem2
 
                     ClearFormData()
                     frmMainForm.Select()
-                    ' The form is disposed only after a successful add. The caller must not use it
-                    ' afterwards.
-                    Me.Dispose(True)
+                    ' The form closes only after a successful add; its FormClosing disposes it once
+                    ' the dialog has ended, so the caller must not use it afterwards.
+                    Me.Close()
                 End If
 
             Else
@@ -607,7 +607,7 @@ Partial Public Class frmAddNewItem2
                     ClearFormData()
                     frmMainForm.Select()
                     frmWait.Visible = False
-                    Me.Dispose(True)
+                    Me.Close()
 
                 End If
 

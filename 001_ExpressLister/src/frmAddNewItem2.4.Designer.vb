@@ -1955,8 +1955,8 @@ Partial Class frmAddNewItem2
         '
         'frmAddNewItem2
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.ClientSize = New System.Drawing.Size(600, 568)
         Me.Controls.Add(Me.tabMyTabs)
         Me.Controls.Add(Me.StatusStrip1)

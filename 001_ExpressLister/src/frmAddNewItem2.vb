@@ -52,9 +52,11 @@ Partial Public Class frmAddNewItem2
             cGetPic3FileName = ""
             If Not (dsCatV2 Is Nothing) Then dsCatV2.Dispose()
 
-            ' The main form is selected before this form disposes itself.
+            ' The main form is selected before this form is disposed. The Dispose is posted, so
+            ' it runs once the dialog's modal loop has ended; Mono cannot dispose a form inside
+            ' its own ShowDialog.
             frmMainForm.Select()
-            Dispose(True)
+            frmMainForm.BeginInvoke(New MethodInvoker(AddressOf Dispose))
         Catch ex As Exception
             MsgBox("In form closing " + ex.Message, MsgBoxStyle.Information, "Express Lister")
         End Try

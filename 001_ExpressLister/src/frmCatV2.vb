@@ -355,13 +355,16 @@ Public Class frmCatV2
             End If
 
             ' Focus goes back to whichever listing form is open before this dialog is disposed.
+            ' The Dispose is posted, so it runs after the modal loop has ended (Mono cannot
+            ' dispose a form inside its own ShowDialog).
             If frmAddNewItem2.Visible Then
                 frmAddNewItem2.Select()
             End If
             If frmEMIF.Visible Then
                 frmEMIF.Select()
             End If
-            Me.Dispose()
+            Me.Close()
+            frmMainForm.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
 
         Catch ex As Exception
             MsgBox(ex.Message)

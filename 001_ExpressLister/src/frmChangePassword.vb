@@ -112,6 +112,8 @@ Public Class frmChangePassword
             drPwd = dtPWD.Select("UN = '" & Replace(sUsername, "'", "''") & "'")
             If drPwd.Length > 0 Then
                 drPwd(0).Item("PWD") = sNewPWD
+                'Saved, so that the new password works at the next login
+                frmMainForm.SaveData()
 
                 'Show message informing that the password has been changed
                 'successfully

@@ -3,13 +3,17 @@ Public Class frmDimensionsReminder
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.DialogResult = Windows.Forms.DialogResult.OK
-        Me.Dispose()
+        ' Closed, not disposed: Mono cannot dispose a form inside its own ShowDialog, and the
+        ' reminder keeps no state between showings.
+        Me.Close()
     End Sub
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
 
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
-        Me.Dispose()
+        ' Closed, not disposed: Mono cannot dispose a form inside its own ShowDialog, and the
+        ' reminder keeps no state between showings.
+        Me.Close()
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked

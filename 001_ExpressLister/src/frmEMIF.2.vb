@@ -61,10 +61,10 @@ Partial Public Class frmEMIF
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         Try
-            ' An empty list and a list with nothing checked are both rejected before any work
-            ' starts, each with its own message.
-            If ListView1.Items.Count <= 0 Then MsgBox("You have no items to edit!", vbInformation, "Express Lister") : Exit Sub
-            If ListView1.CheckedItems.Count <= 0 Then MsgBox("Please select items to edit!", vbInformation, "Express Lister") : Exit Sub
+            ' No items at all and no items to edit are both rejected before any work starts,
+            ' each with its own message.
+            If ListView1.Items.Count + ListView2.Items.Count <= 0 Then MsgBox("You have no items to edit!", vbInformation, "Express Lister") : Exit Sub
+            If ListView2.Items.Count <= 0 Then MsgBox("Please select items to edit!", vbInformation, "Express Lister") : Exit Sub
 
             Dim ErrMsg As String = ""
             ' The classified check runs only when a category is picked in cbxCat. With none

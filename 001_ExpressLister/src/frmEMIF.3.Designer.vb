@@ -240,7 +240,7 @@ Partial Class frmEMIF
         Me.Label5.Name = "Label5"
         Me.Label5.Size = New System.Drawing.Size(307, 13)
         Me.Label5.TabIndex = 8
-        Me.Label5.Text = "Only the fields you set below are changed on the ticked items."
+        Me.Label5.Text = "Only the fields you set below are changed on the items to edit."
         '
         'Label6
         '
@@ -1303,8 +1303,8 @@ Partial Class frmEMIF
         '
         'frmEMIF
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
         Me.ClientSize = New System.Drawing.Size(775, 675)
         Me.Controls.Add(Me.Label3)
         Me.Controls.Add(Me.ListView1)

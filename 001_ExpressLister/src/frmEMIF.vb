@@ -16,7 +16,9 @@ Partial Public Class frmEMIF
         If Not (dsCatV2 Is Nothing) Then
             dsCatV2.Dispose()
         End If
-        Me.Dispose()
+        ' Posted, so the form is disposed after its modal loop has ended (Mono cannot dispose a
+        ' form inside its own ShowDialog).
+        frmMainForm.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
     End Sub
 
     Private Sub frmEMIF_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -119,8 +121,8 @@ Partial Public Class frmEMIF
     End Sub
 
     ''' <summary>
-    ''' This only ticks the items. EditBulkItems works on the ticked items of ListView1, not on
-    ''' ListView2.
+    ''' This only ticks the items. EditBulkItems works on the items moved to ListView2, the items
+    ''' to edit.
     ''' </summary>
     Public Sub SelectAllItems()
         Dim itm As ListViewItem
@@ -293,14 +295,15 @@ Partial Public Class frmEMIF
             retCode = CheckRequirements()
             ErrMsg(Convert.ToString(retCode))
             If retCode = 0 Then
-                nCount = Me.ListView1.CheckedItems.Count
-                ' btnApply has already rejected zero ticked items. With nCount 0 this would
-                ' declare an empty array.
+                ' The items to edit are those moved to ListView2, the list OK and Apply follow.
+                nCount = Me.ListView2.Items.Count
+                ' btnApply has already rejected an empty list. With nCount 0 this would declare
+                ' an empty array.
                 Dim ItemID(nCount - 1) As String
 
                 For i = 0 To nCount - 1
                     ' Tag holds the ItemID string set in DisplayAllItems.
-                    ItemID(i) = Convert.ToString(Me.ListView1.CheckedItems.Item(i).Tag)
+                    ItemID(i) = Convert.ToString(Me.ListView2.Items.Item(i).Tag)
                 Next
 
                 'fields and values that will be updated in DB
@@ -537,14 +540,11 @@ Partial Public Class frmEMIF
 
                 If Me.CloseForm = True Then
                     frmMainForm.Select()
-                    Me.Dispose()
+                    Me.Close()
                 Else
-                    ' Applied items leave ListView1, so the list shows only items not yet edited.
-                    For Each ItemItm In Me.ListView1.CheckedItems
-                        If ItemItm.Checked = True Then
-                            Me.ListView1.Items.Remove(ItemItm)
-                        End If
-                    Next
+                    ' Applied items leave ListView2, so the lists show only items not yet edited.
+                    Me.ListView2.Items.Clear()
+                    CheckItemInListView2()
                 End If
 
             End If
@@ -560,14 +560,14 @@ Partial Public Class frmEMIF
         Dim bClassified As Boolean
         Dim catCode As String
         Try
-            ' The checks run in order: no items at all, nothing ticked, then classified category.
+            ' The checks run in order: no items at all, no items to edit, then classified category.
             ' Each shows a message and stops.
-            If Me.ListView1.Items.Count <= 0 Then
+            If Me.ListView1.Items.Count + Me.ListView2.Items.Count <= 0 Then
                 MsgBox("You have no items to edit!", MsgBoxStyle.Information, "Express Lister")
                 Exit Sub
             End If
 
-            If Me.ListView1.CheckedItems.Count <= 0 Then
+            If Me.ListView2.Items.Count <= 0 Then
                 MsgBox("Please select items to edit!", MsgBoxStyle.Information, "Express Lister")
                 Exit Sub
             End If

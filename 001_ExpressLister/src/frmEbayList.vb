@@ -337,7 +337,8 @@ Public Class frmEbayList
             iDoneSize = iSreenWidth * 1 / 9
         End If
 
-        Me.dgvMapList.DataSource = ""
+        ' Nothing unbinds the grid (a string is no list: the grid throws on "").
+        Me.dgvMapList.DataSource = Nothing
 
         ' eBay ID
         tcol1 = New DataGridViewTextBoxColumn()
@@ -564,7 +565,9 @@ Public Class frmEbayList
             IsWritingToFile = False
             Try
                 Try
-                    thdMapping.Abort()
+                    ' The waiting form is closed on its own thread (CloseWaitingForm); aborting that
+                    ' thread inside its window's calls can leave the display locked.
+                    CloseMappingWaitingForm(thdMapping)
                 Catch exc As ThreadAbortException
                 Catch exc As Exception
 
@@ -589,7 +592,7 @@ Public Class frmEbayList
             Try
                 Try
                     IsWritingToFile = False
-                    thdMapping.Abort()
+                    CloseMappingWaitingForm(thdMapping)
                 Catch exc As ThreadAbortException
                 Catch exc As Exception
 
@@ -672,6 +675,22 @@ Public Class frmEbayList
 
     Delegate Sub DisposeMappingForm()
     Delegate Sub RefreshDGV()
+
+    ''' <summary>
+    ''' Closes the waiting form that MappingWaitingForm shows on thdWaiting, once it is up, on that
+    ''' thread; the thread then ends. The waiting form disabled this form while it was up and,
+    ''' ended by Dispose, does not enable it again (Mono); a disabled form cannot be closed.
+    ''' </summary>
+    Private Sub CloseMappingWaitingForm(ByVal thdWaiting As Thread)
+        Do While (frmWaitingMap Is Nothing OrElse Not frmWaitingMap.IsHandleCreated) And thdWaiting.IsAlive
+            Thread.Sleep(50)
+        Loop
+        If thdWaiting.IsAlive Then
+            frmWaitingMap.Invoke(New DisposeMappingForm(AddressOf CloseWaitingForm))
+        End If
+        thdWaiting.Join()
+        Me.Enabled = True
+    End Sub
 
     ''' <summary>
     ''' Runs on the mapping thread. ShowDialog keeps this thread busy until the dialog closes.

@@ -68,7 +68,8 @@ Public Class frmFindAndReplaceInDescBuilder
             End If
 
             If FoundPos > -1 Then
-
+                ' Find selects the match on Windows but not on Mono, so it is selected here.
+                frmSpellChecker.rtbSource.Select(FoundPos, sSearchText.Length)
             Else
                 MsgBox("The search has reached the end of document. Cannot find " + """" + sSearchText + """" + ".", MsgBoxStyle.Information, "Express Lister")
             End If
@@ -176,7 +177,9 @@ Public Class frmFindAndReplaceInDescBuilder
                 If FoundPos <= -1 Then
                     Exit While
                 End If
-                ' RichTextBox.Find selects the match, so the selection is the text being replaced.
+                ' The match is selected, as RichTextBox.Find does on Windows but not on Mono, so the
+                ' selection is the text being replaced.
+                frmSpellChecker.rtbSource.Select(FoundPos, sSearchText.Length)
                 If frmSpellChecker.rtbSource.SelectedText.Length > 0 Then
                     frmSpellChecker.rtbSource.SelectedText = sNewText
                     nTotalReplaced = nTotalReplaced + 1

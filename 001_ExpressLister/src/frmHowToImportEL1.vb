@@ -17,7 +17,7 @@ Public Class frmHowToImportEL1
             Return cResult
         End Get
         Set(ByVal Value)
-            cResult = False
+            cResult = Value
         End Set
     End Property
     ''' <summary>

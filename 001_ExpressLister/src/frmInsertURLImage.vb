@@ -3,12 +3,16 @@ Public Class frmInsertURLImage
     Private Sub btnInsert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsert.Click
         ' The address goes back through frmSpellChecker.URLImage, and Cancel leaves it empty.
         frmSpellChecker.URLImage = txtURLPic.Text.Trim
-        Me.Dispose()
+        ' The Dispose is posted to the main window, so it runs after the modal loop has ended.
+        Me.Close()
+        frmMainForm.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         frmSpellChecker.URLImage = ""
-        Me.Dispose()
+        ' The Dispose is posted to the main window, so it runs after the modal loop has ended.
+        Me.Close()
+        frmMainForm.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
     End Sub
 
     Public Event DownloadURLImage(ByVal PercentDownloaded As Integer)

@@ -211,8 +211,12 @@ Partial Public Class frmMainForm
             AddHandler frmWaitingImport.FormClosing, New FormClosingEventHandler(AddressOf frmWaitingImport_FormClosing)
 
             If frmWaitingImport.Visible = False Then
-                ' Owned by the main form, unlike the upload dialog.
+                ' Owned by the main form, unlike the upload dialog. The dialog ends by Dispose,
+                ' without a close; Mono then leaves the forms it disabled disabled, so the main
+                ' form gets back the state it had.
+                Dim bEnabled As Boolean = Me.Enabled
                 frmWaitingImport.ShowDialog(Me)
+                Me.Enabled = bEnabled
             End If
             ImportComplete = False
         Catch ex As Exception
@@ -457,8 +461,10 @@ Partial Public Class frmMainForm
 
     Sub DoDisposeWaitingUploadForm()
         Try
+            ' The upload dialog runs on its own thread (UploadWaitingForm on thdWaitingUpload), so
+            ' it is disposed on that thread, not on the main form's.
             If Me.frmWaitingUpload.InvokeRequired Then
-                Me.Invoke(New DisposeWaitingUploadForm(AddressOf Me.CloseWaitingUploadForm))
+                Me.frmWaitingUpload.Invoke(New DisposeWaitingUploadForm(AddressOf Me.CloseWaitingUploadForm))
             Else
                 Me.frmWaitingUpload.Invoke(New DisposeWaitingUploadForm(AddressOf Me.CloseWaitingUploadForm))
             End If
@@ -588,7 +594,9 @@ Partial Public Class frmMainForm
             End If
 
             Try
-                If thdUpload.ThreadState = ThreadState.Running Then
+                ' Any live upload thread is stopped: while it waits for the service its state is
+                ' WaitSleepJoin, not Running.
+                If thdUpload.IsAlive Then
                     thdUpload.Abort()
                 End If
             Catch thdEx As ThreadAbortException

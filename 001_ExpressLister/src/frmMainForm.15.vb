@@ -28,7 +28,19 @@ Partial Public Class frmMainForm
     End Sub
 
     Private Sub DeleteToolStripMenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteToolStripMenuItem3.Click
-
+        Try
+            ' Each entry's Tag holds its ActID, the key of its row in the user's log table.
+            Dim dtActivity As DataTable = im.GetItemMan.Tables("tbl_ActivityLog_" & MyLogin.GetUserName)
+            Dim alSelected As New ArrayList(lvActLog.SelectedItems)
+            For Each lvItem As ListViewItem In alSelected
+                For Each dr As DataRow In dtActivity.Select("ActID = " & CInt(lvItem.Tag))
+                    dtActivity.Rows.Remove(dr)
+                Next
+                lvActLog.Items.Remove(lvItem)
+            Next
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
+        End Try
     End Sub
 
     Private Sub EmptyActivityLogToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EmptyActivityLogToolStripMenuItem.Click

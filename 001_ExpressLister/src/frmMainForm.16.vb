@@ -310,7 +310,7 @@ Partial Public Class frmMainForm
     End Sub
 
     ''' <summary>
-    ''' Replaces each row's StartTime cell with a text cell. Times already past show as ASAP, the
+    ''' Gives each row's StartTime cell a text to show. Times already past show as ASAP, the
     ''' rest as dd/MM/yyyy HH:mm:ss.
     ''' </summary>
     Public Sub DisplayScheduleStartTime(ByVal strTableName As String)
@@ -339,49 +339,51 @@ Partial Public Class frmMainForm
                         ' gives ASAP. At 10:05:30.500, the seconds are equal, so it falls through
                         ' to the date text.
                         If CurrentDateTime.Year > ListItemStartTime.Year Then
-                            CellStartTime = New DataGridViewTextBoxCell()
+                            ' The row's own cell gets a new style whose Format is the text to
+                            ' show. Assigning a new cell would, under Mono, insert it and shift
+                            ' the cells after it, and there the row's cells share their template's
+                            ' style, so the style is replaced rather than changed.
+                            CellStartTime = dgvr.Cells("StartTime")
+                            CellStartTime.Style = New DataGridViewCellStyle()
                             CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                             CellStartTime.ValueType = Type.GetType("System.String")
-                            ' The new cell carries no Value; the text to show is placed in
-                            ' Style.Format.
                             CellStartTime.Style.Format = "ASAP"
-                            dgvr.Cells("StartTime") = CellStartTime
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month > ListItemStartTime.Month Then
-                            CellStartTime = New DataGridViewTextBoxCell()
+                            CellStartTime = dgvr.Cells("StartTime")
+                            CellStartTime.Style = New DataGridViewCellStyle()
                             CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                             CellStartTime.ValueType = Type.GetType("System.String")
                             CellStartTime.Style.Format = "ASAP"
-                            dgvr.Cells("StartTime") = CellStartTime
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month = ListItemStartTime.Month And CurrentDateTime.Day > ListItemStartTime.Day Then
-                            CellStartTime = New DataGridViewTextBoxCell()
+                            CellStartTime = dgvr.Cells("StartTime")
+                            CellStartTime.Style = New DataGridViewCellStyle()
                             CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                             CellStartTime.ValueType = Type.GetType("System.String")
                             CellStartTime.Style.Format = "ASAP"
-                            dgvr.Cells("StartTime") = CellStartTime
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month = ListItemStartTime.Month And CurrentDateTime.Day = ListItemStartTime.Day And CurrentDateTime.Hour > ListItemStartTime.Hour Then
-                            CellStartTime = New DataGridViewTextBoxCell()
+                            CellStartTime = dgvr.Cells("StartTime")
+                            CellStartTime.Style = New DataGridViewCellStyle()
                             CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                             CellStartTime.ValueType = Type.GetType("System.String")
                             CellStartTime.Style.Format = "ASAP"
-                            dgvr.Cells("StartTime") = CellStartTime
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month = ListItemStartTime.Month And CurrentDateTime.Day = ListItemStartTime.Day And CurrentDateTime.Hour = ListItemStartTime.Hour And CurrentDateTime.Minute > ListItemStartTime.Minute Then
-                            CellStartTime = New DataGridViewTextBoxCell()
+                            CellStartTime = dgvr.Cells("StartTime")
+                            CellStartTime.Style = New DataGridViewCellStyle()
                             CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                             CellStartTime.ValueType = Type.GetType("System.String")
                             CellStartTime.Style.Format = "ASAP"
-                            dgvr.Cells("StartTime") = CellStartTime
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month = ListItemStartTime.Month And CurrentDateTime.Day = ListItemStartTime.Day And CurrentDateTime.Hour = ListItemStartTime.Hour And CurrentDateTime.Minute = ListItemStartTime.Minute And CurrentDateTime.Second > ListItemStartTime.Second Then
-                            CellStartTime = New DataGridViewTextBoxCell()
+                            CellStartTime = dgvr.Cells("StartTime")
+                            CellStartTime.Style = New DataGridViewCellStyle()
                             CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                             CellStartTime.ValueType = Type.GetType("System.String")
                             CellStartTime.Style.Format = "ASAP"
-                            dgvr.Cells("StartTime") = CellStartTime
                         Else
-                            CellStartTime = New DataGridViewTextBoxCell()
+                            CellStartTime = dgvr.Cells("StartTime")
+                            CellStartTime.Style = New DataGridViewCellStyle()
                             CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                             CellStartTime.ValueType = Type.GetType("System.String")
                             CellStartTime.Style.Format = CDate(dr.Item("StartTime")).ToString("dd/MM/yyyy HH:mm:ss")
-                            dgvr.Cells("StartTime") = CellStartTime
                         End If
                         ' Only the first data row with this ID is used.
                         Exit For

@@ -30,7 +30,7 @@ Partial Public Class frmMainForm
     Private cPic1PathName As String = ""
     Private cPic2PathName As String = ""
     Private cPic3PathName As String = ""
-    Private cPicUnvail As String = "C:\Temp\picunavail.gif"
+    Private cPicUnvail As String = "C:\Temp\picunavail.jpg"
     Private FileNameToImport As String = ""
 
     Private MaxActID As Integer = 0

@@ -186,6 +186,9 @@ Partial Public Class frmMainForm
                 Exit Sub
             End If
             RemoveItemsToRecycle()
+            ' The grid is re-bound, as the other delete entries do, so the removed rows leave it.
+            RefreshDataGridView(dgOverView.DataSource.ToString())
+            HideColsMappedTable()
         Catch ex As Exception
             MsgBox(ex.Message(), MsgBoxStyle.OkOnly, "Express Lister")
         End Try
@@ -434,6 +437,9 @@ Partial Public Class frmMainForm
                     ' stay over the dialog.
                     frmWait.Visible = False
                     frmShowFees.ShowDialog(Me)
+                    ' frmShowFees ends itself with Dispose; Mono then leaves its owner disabled,
+                    ' where Windows enables it again when the modal loop ends.
+                    Me.Enabled = True
                 Else
                     For Each dRow In dgOverView.SelectedRows
                         ItemID = dRow.Cells("ItemID").Value
@@ -496,6 +502,9 @@ Partial Public Class frmMainForm
                     frmShowFees.RichTextBox1.Text = ShowMsg
                     frmWait.Visible = False
                     frmShowFees.ShowDialog(Me)
+                    ' frmShowFees ends itself with Dispose; Mono then leaves its owner disabled,
+                    ' where Windows enables it again when the modal loop ends.
+                    Me.Enabled = True
                 End If
             End If
         Catch notConnect As WebException

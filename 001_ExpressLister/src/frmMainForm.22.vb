@@ -11,6 +11,9 @@ Partial Class frmMainForm
         Dim bChangeUN As Integer = 0
         Dim msg_YesNo As String
 
+        ' The Try covers the user check too, so that an unreachable service is reported, as in
+        ' SelectedItemsToolStripMenuItem3_Click, instead of ending the program.
+        Try
         ' CheckUserIDChange returns -1 when the user is not authorised and -2 when the username
         ' was changed on the site. Any other value goes on to the listing policy check.
         bChangeUN = CheckUserIDChange()
@@ -40,7 +43,6 @@ Partial Class frmMainForm
             End If
         End If
 
-        Try
 
             ' With no table bound, the method exits without a message. The "no items" message is
             ' only for a bound but empty grid.

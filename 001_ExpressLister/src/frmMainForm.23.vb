@@ -80,6 +80,9 @@ Partial Public Class frmMainForm
     Public Sub ShowSchedule()
         Try
             My.Forms.frmScheduleStartTime.ShowDialog(Me)
+            ' The dialog ends itself with Dispose; Mono then leaves its owner disabled, where
+            ' Windows enables it again when the modal loop ends.
+            Me.Enabled = True
         Catch ex As Exception
 
         End Try

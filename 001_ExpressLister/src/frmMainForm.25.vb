@@ -456,8 +456,11 @@ Partial Public Class frmMainForm
         ' Must stay after every step above, because those steps read MyLogin.GetUserName() as the
         ' old name to find and replace.
         MyLogin.GetUserName = sNewUN
-        ' Unbinds the grid after the rename.
-        dgOverView.DataSource = ""
+        ' Saved under the new name: SaveData also writes the folder tree into the user's folder,
+        ' which now has the new name.
+        SaveData()
+        ' Unbinds the grid after the rename (Nothing: a string is no list, the grid throws on "").
+        dgOverView.DataSource = Nothing
 
 
     End Sub
@@ -493,8 +496,6 @@ Partial Public Class frmMainForm
                 Next
             Next
         Next
-        ' Called only after every table and cell has been renamed.
-        SaveData()
     End Sub
 
 

@@ -640,6 +640,9 @@ Partial Public Class frmMainForm
 
             If frmWaiting.Visible = False Then
                 frmWaiting.ShowDialog(Me)
+                ' The thread ends the dialog with Dispose, not Close; Mono then leaves its owner
+                ' disabled, where Windows enables it again when the modal loop ends.
+                Me.Enabled = True
             End If
             DownloadComplete = False
         Catch ex As Exception

@@ -95,6 +95,7 @@ Partial Public Class frmMainForm
         ToolStripStatusLabel4.Text = "| Status: Connected"
         DisableControls2(True)
         SaveData()
+        ShowAutoUpdateState()
 
         Dim dtAutoUpdate As DataTable = im.GetItemMan.Tables("AutoUpdate_" & sUser)
         If dtAutoUpdate.Rows.Count > 0 AndAlso CBool(dtAutoUpdate.Rows(0)("IsAutoUpdate")) Then

@@ -159,6 +159,11 @@ Partial Public Class frmMainForm
             Dim nd As New TreeNode()
             Dim str As String
             str = e.Label()
+            ' The root folder has no parent and keeps its name (Rename skips it as well).
+            If e.Node.Parent Is Nothing Then
+                e.CancelEdit = True
+                Exit Sub
+            End If
             ' The search covers the whole subtree under the parent, not only direct siblings, so a
             ' name used anywhere in that branch is refused.
             nd = GetNodeByText(e.Node.Parent.Nodes, str)

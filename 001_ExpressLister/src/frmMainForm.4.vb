@@ -108,6 +108,7 @@ Partial Public Class frmMainForm
                     MapDataTable(oDt)
                     dgOverView.DataSource = cMappedTable
                     HideColsMappedTable()
+                    dgvTableSourceName = dgOverView.DataSource.ToString
                     tvItemMan.SelectedNode = tvItemMan.TopNode
                 End If
             End If
@@ -418,6 +419,8 @@ Partial Public Class frmMainForm
                 dgOverView.DataSource = cMappedTable
                 ' Remembers the new folder's table name for later imports.
                 TargetImportTable = dgOverView.DataSource.ToString
+                ' and as the folder the grid shows, which a drag of its rows starts from.
+                dgvTableSourceName = dgOverView.DataSource.ToString
 
                 HideColsMappedTable()
                 SaveData()

@@ -117,6 +117,7 @@ Partial Public Class frmMainForm
                 MapDataTable(cMyTable)
                 dgOverView.DataSource = cMappedTable
                 HideColsMappedTable()
+                dgvTableSourceName = dgOverView.DataSource.ToString
                 tvItemMan.SelectedNode = tvItemMan.TopNode
             End If
         Catch ex As Exception

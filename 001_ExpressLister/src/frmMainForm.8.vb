@@ -100,9 +100,9 @@ Partial Public Class frmMainForm
                     sPost = "Flat postage - all buyers see the same cost: $" & c.ToString
             End Select
 
-            ' A non-empty BuyNow selects the fixed-price layout. Otherwise the start price and bid
-            ' increment are shown.
-            If CStr(MyRec.Item("BuyNow")).Length > 0 Then
+            ' A BuyNow price (a blank one is stored as 0) selects the fixed-price layout. Otherwise
+            ' the start price and bid increment are shown.
+            If CDec(MyRec.Item("BuyNow")) > 0 Then
                 strHTMLPage &= "BuyNow price: <b>$" & CStr(MyRec.Item("BuyNow")) & "</b><br/>"
                 strHTMLPage &= "Postage & Handling: " & sPost & "<br/>"
                 strHTMLPage &= "Stock Qty: " & CStr(MyRec.Item("Quantity")) & "<br/><hr/>"
@@ -200,10 +200,12 @@ Partial Public Class frmMainForm
             Dim sw As New StreamWriter(MyFile, False)
             sw.Write(strHTMLPage)
             sw.Close()
+            ' The path is quoted so that it reaches the browser as one argument with its
+            ' backslashes (Mono reads an unquoted backslash as an escape).
             If browser.Contains("firefox") = True Then
-                Process.Start(browser, MyFile)
+                Process.Start(browser, """" & MyFile & """")
             Else
-                Process.Start(browser, MyFile)
+                Process.Start(browser, """" & MyFile & """")
             End If
 
 
@@ -234,8 +236,8 @@ Partial Public Class frmMainForm
 
     ''' <summary>
     ''' Splits one comma-separated line into MyAL. Commas split fields only while bStartPos is True,
-    ''' meaning outside a quoted section. A field is added only when a comma or a closing quote plus
-    ''' comma ends it.
+    ''' meaning outside a quoted section. A field ends at a comma, at a closing quote plus comma, or
+    ''' at the end of the line; the quotes around a quoted field are not part of its value.
     ''' </summary>
     Public Sub Split_eBay_Values(ByRef MyAL As ArrayList, ByVal MyItem As String)
         Dim strTemp As String = ""
@@ -274,7 +276,6 @@ Partial Public Class frmMainForm
                             strTemp = strTemp & MyItem.Substring(aLoop2, 1)
                             aLoop2 = aLoop2 + 2
                         ElseIf Asc(MyItem(aLoop2)) = 34 And Asc(MyItem(nFind44)) = 44 Then
-                            strTemp = strTemp & MyItem.Substring(aLoop2, 1)
                             MyAL.Add(strTemp)
                             strTemp = ""
                             ' Moves aLoop past both the quote and the comma, so the outer loop
@@ -287,12 +288,23 @@ Partial Public Class frmMainForm
                             aLoop2 = aLoop2 + 1
                         End If
                     End While
+                    ' A quoted field that ends the line: its last character is the closing quote.
+                    If bStartPos = False Then
+                        If aLoop2 = MyItem.Length - 1 AndAlso Asc(MyItem(aLoop2)) <> 34 Then
+                            strTemp = strTemp & MyItem.Substring(aLoop2, 1)
+                        End If
+                        aLoop = MyItem.Length
+                    End If
                 Case Else
                     strTemp = strTemp & MyItem.Substring(aLoop, 1)
                     aLoop = aLoop + 1
             End Select
 
         End While
+        ' The last field of the line has no comma after it (it is empty after a final comma).
+        If MyItem.Length > 0 Then
+            MyAL.Add(strTemp)
+        End If
 
     End Sub
 

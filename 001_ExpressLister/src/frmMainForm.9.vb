@@ -42,6 +42,14 @@ Partial Public Class frmMainForm
         'Display missing img
         InitMissingImg()
 
+        ' The waiting form is shown right after this thread starts. A short file is read before
+        ' that form has a window, and it could then not be closed at the end.
+        Dim iWait As Integer = 0
+        Do While (frmWaitingImport Is Nothing OrElse frmWaitingImport.IsDisposed OrElse Not frmWaitingImport.IsHandleCreated) And iWait < 100
+            Thread.Sleep(50)
+            iWait += 1
+        Loop
+
         Try
             If FileIO.FileSystem.DirectoryExists("C:\Temp") = False Then
                 FileIO.FileSystem.CreateDirectory("C:\Temp")
@@ -1714,7 +1722,16 @@ Partial Public Class frmMainForm
             ImportComplete = True
 
         Catch ex As Exception
-            ' Rows added before the error stay in the tables and in Details.xml.
+            ' Rows added before the error stay in the tables and in Details.xml. The waiting form
+            ' is closed as on completion, since its own close is refused.
+            Try
+                If frmWaitingImport.InvokeRequired = True Then
+                    Me.Invoke(New DisposeWaitingImportForm(AddressOf DoDisposeWaitingImportForm))
+                Else
+                    frmWaitingImport.Invoke(New DisposeWaitingImportForm(AddressOf DoDisposeWaitingImportForm))
+                End If
+            Catch exClose As Exception
+            End Try
             MsgBox(ex.Message, _
                     MsgBoxStyle.Information, "Error")
         Finally

@@ -1118,7 +1118,7 @@ Partial Class frmMainForm
         '
         Me.tvItemMan.AllowDrop = True
         Me.tvItemMan.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.tvItemMan.LabelEdit = True
+        Me.tvItemMan.LabelEdit = False
         Me.tvItemMan.Location = New System.Drawing.Point(0, 23)
         Me.tvItemMan.Name = "tvItemMan"
         Me.tvItemMan.Size = New System.Drawing.Size(230, 330)

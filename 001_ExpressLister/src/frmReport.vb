@@ -159,6 +159,7 @@ Public Class frmReport
             Next
 
             Dim reportDataSource As Microsoft.Reporting.WinForms.ReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("ExpressLister_RptItems2", Me.BindingSource1)
+            Me.ReportViewer1.LocalReport.DataSources.Clear()
             Me.ReportViewer1.LocalReport.DataSources.Add(reportDataSource)
             Me.ReportViewer1.LocalReport.ReportEmbeddedResource = "ExpressLister.Report3.rdlc"
             Me.BindingSource1.DataSource = rItems1
@@ -189,6 +190,7 @@ Public Class frmReport
             Next
 
             Dim reportDataSource As Microsoft.Reporting.WinForms.ReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("ExpressLister_RptItems3", Me.BindingSource1)
+            Me.ReportViewer1.LocalReport.DataSources.Clear()
             Me.ReportViewer1.LocalReport.DataSources.Add(reportDataSource)
             Me.ReportViewer1.LocalReport.ReportEmbeddedResource = "ExpressLister.Report4.rdlc"
             Me.BindingSource1.DataSource = rItems1
@@ -220,6 +222,7 @@ Public Class frmReport
             Next
 
             Dim reportDataSource As Microsoft.Reporting.WinForms.ReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("ExpressLister_RptItems4", Me.BindingSource1)
+            Me.ReportViewer1.LocalReport.DataSources.Clear()
             Me.ReportViewer1.LocalReport.DataSources.Add(reportDataSource)
             Me.ReportViewer1.LocalReport.ReportEmbeddedResource = "ExpressLister.Report5.rdlc"
             Me.BindingSource1.DataSource = rItems1
@@ -251,6 +254,7 @@ Public Class frmReport
             Next
 
             Dim reportDataSource As Microsoft.Reporting.WinForms.ReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("ExpressLister_RptItems5", Me.BindingSource1)
+            Me.ReportViewer1.LocalReport.DataSources.Clear()
             Me.ReportViewer1.LocalReport.DataSources.Add(reportDataSource)
             Me.ReportViewer1.LocalReport.ReportEmbeddedResource = "ExpressLister.Report6.rdlc"
             Me.BindingSource1.DataSource = rItems1
@@ -282,6 +286,7 @@ Public Class frmReport
             Next
 
             Dim reportDataSource As Microsoft.Reporting.WinForms.ReportDataSource = New Microsoft.Reporting.WinForms.ReportDataSource("ExpressLister_RptItems6", Me.BindingSource1)
+            Me.ReportViewer1.LocalReport.DataSources.Clear()
             Me.ReportViewer1.LocalReport.DataSources.Add(reportDataSource)
             Me.ReportViewer1.LocalReport.ReportEmbeddedResource = "ExpressLister.Report7.rdlc"
             Me.BindingSource1.DataSource = rItems1

@@ -7,8 +7,9 @@ Imports System.IO
 Public Class frmSaveItemTemplate
 
     Private Sub frmSaveItemTemplate_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' The default instance starts empty the next time it is opened.
-        Me.Dispose()
+        ' The default instance starts empty the next time it is opened. The Dispose is posted,
+        ' so it runs after the modal loop has ended.
+        frmMainForm.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click

@@ -66,9 +66,8 @@ Public Class frmScheduleStartTime
                 ' Same idea for minutes. Example: 09:37 with minute 05 gives AddMinutes(5 - 37 =
                 ' -32), so 09:05.
                 cDateSelected = cDateSelected.AddMinutes((MinsSchedled - cDateSelected.Minute))
-                ' Year, month, day and hour are checked against cToday in turn. Minutes are never
-                ' compared, so an earlier minute in the current hour falls through to the Else
-                ' branch.
+                ' Year, month, day, and hour with minute are checked against cToday in turn, so
+                ' an earlier minute in the current hour also counts as past.
                 If cDateSelected.Year < cToday.Year Then
                     If MsgBox(strMsg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Date Adjustment") = MsgBoxResult.Yes Then
                         ' On Yes the past time itself becomes cToday and is applied as chosen.
@@ -91,7 +90,7 @@ Public Class frmScheduleStartTime
                     Else
                         Exit Sub
                     End If
-                ElseIf cDateSelected.Year = cToday.Year And cDateSelected.Month = cToday.Month And cDateSelected.Day = cToday.Day And cDateSelected.Hour < cToday.Hour Then
+                ElseIf cDateSelected.Year = cToday.Year And cDateSelected.Month = cToday.Month And cDateSelected.Day = cToday.Day And (cDateSelected.Hour < cToday.Hour Or (cDateSelected.Hour = cToday.Hour And cDateSelected.Minute < cToday.Minute)) Then
                     If MsgBox(strMsg, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Date Adjustment") = MsgBoxResult.Yes Then
                         cToday = cDateSelected
                         Call ApplyScheduleStartTime()
@@ -158,13 +157,15 @@ Public Class frmScheduleStartTime
                         ' EndTime is StartTime plus Duration days. Example: a start of 05/03 09:05
                         ' with Duration 7 ends 12/03 09:05.
                         dr("EndTime") = DateAdd(DateInterval.Day, dr("Duration"), dr("StartTime"))
-                        ' The grid cell is replaced with a new centred text cell. Its shown text
-                        ' goes in Style.Format, not Value.
-                        Dim cell As New DataGridViewTextBoxCell()
+                        ' The row's own cell gets a new centred style whose Format is the text to
+                        ' show. Assigning a new cell to the row would, under Mono, insert it and
+                        ' shift the cells after it, and there the row's cells share their
+                        ' template's style, so the style is replaced rather than changed.
+                        Dim cell As DataGridViewCell = r1.Cells("StartTime")
+                        cell.Style = New DataGridViewCellStyle()
                         cell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                         cell.ValueType = Type.GetType("System.String")
                         cell.Style.Format = "ASAP"
-                        r1.Cells("StartTime") = cell
                         Exit For
                     End If
                 Next
@@ -186,11 +187,11 @@ Public Class frmScheduleStartTime
                     If CStr(dr("ItemID")) = ItemID Then
                         dr("StartTime") = cToday
                         dr("EndTime") = DateAdd(DateInterval.Day, dr("Duration"), dr("StartTime"))
-                        Dim cell As New DataGridViewTextBoxCell()
+                        Dim cell As DataGridViewCell = r1.Cells("StartTime")
+                        cell.Style = New DataGridViewCellStyle()
                         cell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                         cell.ValueType = Type.GetType("System.String")
                         cell.Style.Format = "ASAP"
-                        r1.Cells("StartTime") = cell
                         Exit For
                     End If
                 Next
@@ -230,12 +231,12 @@ Public Class frmScheduleStartTime
                     If CStr(dr("ItemID")) = ItemID Then
                         dr("StartTime") = ScheduleDateTime
                         dr("EndTime") = DateAdd(DateInterval.Day, dr("Duration"), dr("StartTime"))
-                        Dim cell As New DataGridViewTextBoxCell()
+                        Dim cell As DataGridViewCell = r1.Cells("StartTime")
+                        cell.Style = New DataGridViewCellStyle()
                         cell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                         cell.ValueType = Type.GetType("System.String")
                         ' This fixed day-first pattern is used whatever the user's culture.
                         cell.Style.Format = CDate(dr("StartTime")).ToString("dd/MM/yyyy HH:mm:ss")
-                        r1.Cells("StartTime") = cell
                         Exit For
                     End If
                 Next
@@ -256,11 +257,11 @@ Public Class frmScheduleStartTime
                     If CStr(dr("ItemID")) = ItemID Then
                         dr("StartTime") = ScheduleDateTime
                         dr("EndTime") = DateAdd(DateInterval.Day, dr("Duration"), dr("StartTime"))
-                        Dim cell As New DataGridViewTextBoxCell()
+                        Dim cell As DataGridViewCell = r1.Cells("StartTime")
+                        cell.Style = New DataGridViewCellStyle()
                         cell.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
                         cell.ValueType = Type.GetType("System.String")
                         cell.Style.Format = CDate(dr("StartTime")).ToString("dd/MM/yyyy HH:mm:ss")
-                        r1.Cells("StartTime") = cell
                         Exit For
                     End If
                 Next

@@ -145,14 +145,12 @@ Public Class frmSearch
                     Dim oSelectedItem As ListViewItem
                     oSelectedItem = frmMainForm.lvItemContainer.Items(1)
                     oSelectedItem.BackColor = Color.LightGray
-                    frmMainForm.ShowUploadList()
                     oSelectedItem.BackColor = Color.LightSalmon
                 End If
                 If tmp(1).Contains("tbl_RecycleBin_") Then
                     Dim oSelectedItem As ListViewItem
                     oSelectedItem = frmMainForm.lvItemContainer.Items(2)
                     oSelectedItem.BackColor = Color.LightGray
-                    frmMainForm.ShowUploadList()
                     oSelectedItem.BackColor = Color.LightSalmon
                 End If
                 Dim iRowIndex As Integer = 0
@@ -441,10 +439,10 @@ Public Class frmSearch
                 Case 0
                     For Each oTable In oItemMat.GetItemMan.Tables
                         ' Only tables whose names end with the user name are searched, minus the
-                        ' five per-user tables named here. The same filter is repeated in every
+                        ' six per-user tables named here. The same filter is repeated in every
                         ' Case except 2, so a change to the excluded names has to be made in each
                         ' one.
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             ' A DBNull in any column compared below makes CType to String throw.
                             ' The Catch at the end then stops the whole pass, and none of its hits
                             ' reach stkTables. A table that passes the name filter but lacks one
@@ -490,7 +488,7 @@ Public Class frmSearch
                     Next
                 Case 1
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -534,24 +532,24 @@ Public Class frmSearch
                     For Each oRow In table.Rows
                         If IsCaseSensitive = False Then
                             If IsMatchWord = True Then
-                                If String.Compare(CType(oRow("Detail"), String), sSearch, True) = 0 Then
+                                If String.Compare(CType(oRow("Detail"), String), sSearch, True) = 0 And Not frmMainForm.ItemMan.FindItem(CStr(oRow("ItemID")), frmMainForm.Login) Is Nothing Then
                                     strItemFound = CStr(oRow("ItemID")) & "," & frmMainForm.ItemMan.FindItem(CStr(oRow("ItemID")), frmMainForm.Login)
                                     tResults.Push(strItemFound)
                                 End If
                             Else
-                                If InStr(CType(oRow("Detail"), String), sSearch, CompareMethod.Text) > 0 Then
+                                If InStr(CType(oRow("Detail"), String), sSearch, CompareMethod.Text) > 0 And Not frmMainForm.ItemMan.FindItem(CStr(oRow("ItemID")), frmMainForm.Login) Is Nothing Then
                                     strItemFound = CStr(oRow("ItemID")) & "," & frmMainForm.ItemMan.FindItem(CStr(oRow("ItemID")), frmMainForm.Login)
                                     tResults.Push(strItemFound)
                                 End If
                             End If
                         Else
                             If IsMatchWord = True Then
-                                If String.Compare(CType(oRow("Detail"), String), sSearch, False) = 0 Then
+                                If String.Compare(CType(oRow("Detail"), String), sSearch, False) = 0 And Not frmMainForm.ItemMan.FindItem(CStr(oRow("ItemID")), frmMainForm.Login) Is Nothing Then
                                     strItemFound = CStr(oRow("ItemID")) & "," & frmMainForm.ItemMan.FindItem(CStr(oRow("ItemID")), frmMainForm.Login)
                                     tResults.Push(strItemFound)
                                 End If
                             Else
-                                If InStr(CType(oRow("Detail"), String), sSearch, CompareMethod.Binary) > 0 Then
+                                If InStr(CType(oRow("Detail"), String), sSearch, CompareMethod.Binary) > 0 And Not frmMainForm.ItemMan.FindItem(CStr(oRow("ItemID")), frmMainForm.Login) Is Nothing Then
                                     strItemFound = CStr(oRow("ItemID")) & "," & frmMainForm.ItemMan.FindItem(CStr(oRow("ItemID")), frmMainForm.Login)
                                     tResults.Push(strItemFound)
                                 End If
@@ -560,7 +558,7 @@ Public Class frmSearch
                     Next
                 Case 3
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -596,7 +594,7 @@ Public Class frmSearch
                     ' next.
                     Dim IsTitleFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -606,13 +604,12 @@ Public Class frmSearch
                                             IsTitleFound = True
                                         End If
                                         If IsTitleFound = False Then
-                                            ' The lookup takes no value from oRow. It runs once
-                                            ' for every row whose own fields did not match, with
-                                            ' the same arguments each time. The third argument
-                                            ' follows IsMatchWord and the fourth follows
+                                            ' The description of this row's item is looked up
+                                            ' when its own fields did not match. The third
+                                            ' argument follows IsMatchWord and the fourth follows
                                             ' IsCaseSensitive, in the same pattern as the other
                                             ' three branches.
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -626,7 +623,7 @@ Public Class frmSearch
                                             IsTitleFound = True
                                         End If
                                         If IsTitleFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -642,7 +639,7 @@ Public Class frmSearch
                                             IsTitleFound = True
                                         End If
                                         If IsTitleFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -656,7 +653,7 @@ Public Class frmSearch
                                             IsTitleFound = True
                                         End If
                                         If IsTitleFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -673,7 +670,7 @@ Public Class frmSearch
                 Case 5
                     Dim IsSubTitleFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -683,7 +680,7 @@ Public Class frmSearch
                                             IsSubTitleFound = True
                                         End If
                                         If IsSubTitleFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -697,7 +694,7 @@ Public Class frmSearch
                                             IsSubTitleFound = True
                                         End If
                                         If IsSubTitleFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -713,7 +710,7 @@ Public Class frmSearch
                                             IsSubTitleFound = True
                                         End If
                                         If IsSubTitleFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -727,7 +724,7 @@ Public Class frmSearch
                                             IsSubTitleFound = True
                                         End If
                                         If IsSubTitleFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -744,7 +741,7 @@ Public Class frmSearch
                 Case 6
                     Dim IsDesFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -754,7 +751,7 @@ Public Class frmSearch
                                             IsDesFound = True
                                         End If
                                         If IsDesFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -768,7 +765,7 @@ Public Class frmSearch
                                             IsDesFound = True
                                         End If
                                         If IsDesFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -784,7 +781,7 @@ Public Class frmSearch
                                             IsDesFound = True
                                         End If
                                         If IsDesFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -798,7 +795,7 @@ Public Class frmSearch
                                             IsDesFound = True
                                         End If
                                         If IsDesFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -817,7 +814,7 @@ Public Class frmSearch
                     Next
                 Case 7
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -850,7 +847,7 @@ Public Class frmSearch
                     Next
                 Case 8
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -883,7 +880,7 @@ Public Class frmSearch
                     Next
                 Case 9
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -917,7 +914,7 @@ Public Class frmSearch
                 Case 10
                     Dim IsRefFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -927,7 +924,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -941,7 +938,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -957,7 +954,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -971,7 +968,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -989,7 +986,7 @@ Public Class frmSearch
                     Next
                 Case 11
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -1022,7 +1019,7 @@ Public Class frmSearch
                 Case 12
                     Dim IsRefFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -1032,7 +1029,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1046,7 +1043,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1062,7 +1059,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1076,7 +1073,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1093,7 +1090,7 @@ Public Class frmSearch
                 Case 13
                     Dim IsRefFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -1103,7 +1100,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1117,7 +1114,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1133,7 +1130,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1147,7 +1144,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1164,7 +1161,7 @@ Public Class frmSearch
                 Case 14
                     Dim IsRefFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -1174,7 +1171,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1188,7 +1185,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, False)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, False)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1204,7 +1201,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, True, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, True, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1218,7 +1215,7 @@ Public Class frmSearch
                                             IsRefFound = True
                                         End If
                                         If IsRefFound = False Then
-                                            Dim DescID As String = frmMainForm.ItemMan.SearchDescription(sSearch, frmMainForm.Login, False, True)
+                                            Dim DescID As String = SearchRowDescription(oRow, sSearch, False, True)
                                             If Not DescID = "" Then
                                                 strItemFound = DescID & "," & frmMainForm.ItemMan.FindItem(DescID, frmMainForm.Login)
                                                 tResults.Push(strItemFound)
@@ -1250,6 +1247,27 @@ Public Class frmSearch
             MsgBox(ex.Message)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The ItemID of oRow when the item's own description in Details.xml matches sPattern, else
+    ''' "". MatchWord and CaseSensitive compare as ItemManager.SearchDescription does.
+    ''' </summary>
+    Private Function SearchRowDescription(ByVal oRow As DataRow, ByVal sPattern As String, ByVal MatchWord As Boolean, ByVal CaseSensitive As Boolean) As String
+        Dim strDetailsPath As String = Application.StartupPath & "\UserDat\" & frmMainForm.Login.GetUserName & "\Details.xml"
+        Dim DS As New DataSet
+        DS.ReadXml(strDetailsPath, System.Data.XmlReadMode.ReadSchema)
+        For Each dr As DataRow In DS.Tables(0).Select("ItemID = " & CStr(oRow("ItemID")))
+            Dim sDetail As String = CStr(dr("Detail"))
+            If MatchWord Then
+                If String.Compare(sDetail, sPattern, Not CaseSensitive) = 0 Then Return CStr(oRow("ItemID"))
+            ElseIf CaseSensitive Then
+                If InStr(sDetail, sPattern, CompareMethod.Binary) > 0 Then Return CStr(oRow("ItemID"))
+            Else
+                If InStr(sDetail, sPattern, CompareMethod.Text) > 0 Then Return CStr(oRow("ItemID"))
+            End If
+        Next
+        Return ""
+    End Function
 
     ''' <summary>
     ''' Rewrites the row named by LastFoundItem, which is the hit StartSearching showed last, in the
@@ -1300,6 +1318,7 @@ Public Class frmSearch
                     For index As Integer = 0 To rows.Length - 1
                         rows(index)("Detail") = rows(index)("Detail").Replace(cbxRepFindWhat.Text, sPattern)
                     Next
+                    DS.WriteXml(strDetailsPath, System.Data.XmlWriteMode.WriteSchema)
                 Case 3
                     For Each oRow In oTable.Rows
                         If oRow("ItemID") = strSelectedItems(0) Then
@@ -1325,6 +1344,7 @@ Public Class frmSearch
                     For index As Integer = 0 To rows.Length - 1
                         rows(index)("Detail") = rows(index)("Detail").Replace(cbxRepFindWhat.Text, sPattern)
                     Next
+                    DS.WriteXml(strDetailsPath, System.Data.XmlWriteMode.WriteSchema)
                     frmMainForm.RefreshDataGridView(oTable.TableName)
                     frmMainForm.HideColsMappedTable()
                 Case 5
@@ -1342,6 +1362,7 @@ Public Class frmSearch
                     For index As Integer = 0 To rows.Length - 1
                         rows(index)("Detail") = rows(index)("Detail").Replace(cbxRepFindWhat.Text, sPattern)
                     Next
+                    DS.WriteXml(strDetailsPath, System.Data.XmlWriteMode.WriteSchema)
                     frmMainForm.RefreshDataGridView(oTable.TableName)
                     frmMainForm.HideColsMappedTable()
                 Case 6
@@ -1360,6 +1381,7 @@ Public Class frmSearch
                     For index As Integer = 0 To rows.Length - 1
                         rows(index)("Detail") = rows(index)("Detail").Replace(cbxRepFindWhat.Text, sPattern)
                     Next
+                    DS.WriteXml(strDetailsPath, System.Data.XmlWriteMode.WriteSchema)
                     frmMainForm.RefreshDataGridView(oTable.TableName)
                     frmMainForm.HideColsMappedTable()
                 Case 7
@@ -1402,6 +1424,7 @@ Public Class frmSearch
                     For index As Integer = 0 To rows.Length - 1
                         rows(index)("Detail") = rows(index)("Detail").Replace(cbxRepFindWhat.Text, sPattern)
                     Next
+                    DS.WriteXml(strDetailsPath, System.Data.XmlWriteMode.WriteSchema)
                 Case 11
                     For Each oRow In oTable.Rows
                         If oRow("ItemID") = strSelectedItems(0) Then
@@ -1429,6 +1452,7 @@ Public Class frmSearch
                     For index As Integer = 0 To rows.Length - 1
                         rows(index)("Detail") = rows(index)("Detail").Replace(cbxRepFindWhat.Text, sPattern)
                     Next
+                    DS.WriteXml(strDetailsPath, System.Data.XmlWriteMode.WriteSchema)
                     frmMainForm.RefreshDataGridView(oTable.TableName)
                     frmMainForm.HideColsMappedTable()
                 Case 13
@@ -1447,6 +1471,7 @@ Public Class frmSearch
                     For index As Integer = 0 To rows.Length - 1
                         rows(index)("Detail") = rows(index)("Detail").Replace(cbxRepFindWhat.Text, sPattern)
                     Next
+                    DS.WriteXml(strDetailsPath, System.Data.XmlWriteMode.WriteSchema)
                 Case 14
                     For Each oRow In oTable.Rows
                         If oRow("ItemID") = strSelectedItems(0) Then
@@ -1464,6 +1489,7 @@ Public Class frmSearch
                     For index As Integer = 0 To rows.Length - 1
                         rows(index)("Detail") = rows(index)("Detail").Replace(cbxRepFindWhat.Text, sPattern)
                     Next
+                    DS.WriteXml(strDetailsPath, System.Data.XmlWriteMode.WriteSchema)
                     frmMainForm.RefreshDataGridView(oTable.TableName)
                     frmMainForm.HideColsMappedTable()
             End Select
@@ -1530,14 +1556,14 @@ Public Class frmSearch
         If cbxRepFindWhat.Text.Length <= 0 Then
             Exit Sub
         End If
+        CheckCase2()
+        CheckMatchWord2()
         Dim findThis As String = cbxRepFindWhat.Text
         Dim LastSearches As ArrayList = frmMainForm.LastSearches
         Dim i As Integer
         Dim bExist As Boolean = False
         For i = 0 To LastSearches.Count - 1
-            ' IsCaseSensitive still holds the value from the last CheckCase or CheckCase2 call.
-            ' This handler does not read chkRepCaseSensitive or chkRepMatchWord, so the history
-            ' checks and the IndexItem passes below use whatever the last Find Next click set.
+            ' IsCaseSensitive holds the Replace tab's Case Sensitive box, read above.
             If IsCaseSensitive = False Then
                 If String.Compare(CType(LastSearches(i), String), findThis, True) = 0 Then
                     bExist = True
@@ -1581,23 +1607,18 @@ Public Class frmSearch
             LastReplace.Add(pattern)
             cbxReplace.Items.Add(pattern)
         End If
-        ' The field set comes from the Replace tab. The case and word settings do not, as noted
-        ' above.
+        ' The field set comes from the Replace tab, as the case and word settings do.
         CheckSearchOption2()
         If ReadyToReplace = False Then
             If found = False Then
                 stkTables.Clear()
                 IndexItem(cbxRepFindWhat.Text, SearchOption)
             End If
+            ' StartSearching shows a hit when the list still holds one, the last one included; the
+            ' next click then replaces it.
+            Dim bHitShown As Boolean = stkTables.Count > 0
             StartSearching(cbxRepFindWhat.Text, SearchOption)
-            ' This is checked after StartSearching has already popped the hit it showed. When that
-            ' hit was the last one left, ReadyToReplace stays False and the next click searches
-            ' again instead of replacing.
-            If stkTables.Count > 0 Then
-                ReadyToReplace = True
-            Else
-                ReadyToReplace = False
-            End If
+            ReadyToReplace = bHitShown
         Else
             ' This acts on LastFoundItem, the hit shown by the previous click, and not on the next
             ' entry still on stkTables.
@@ -1605,10 +1626,8 @@ Public Class frmSearch
             If stkTables.Count <= 0 Then
                 MsgBox("The application has finished the replacement for '" & cbxReplace.Text & "'", MsgBoxStyle.Information)
                 ReadyToReplace = False
-                ' If this pass finds the replacement text, found is True again, and the block
-                ' below does not rebuild the list for the find text.
+                ' The block below then rebuilds the list for the find text.
                 found = False
-                IndexItem(cbxReplace.Text, SearchOption)
             End If
             If found = False Then
                 stkTables.Clear()

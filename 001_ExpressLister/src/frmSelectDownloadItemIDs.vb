@@ -159,7 +159,7 @@ Public Class frmSelectDownloadItemIDs
             If Not bytedatalist Is Nothing Then
                 If bytedatalist.Length > 0 Then
                     ds = UnzipBytes(bytedatalist)
-                    If Not ds Is Nothing And ds.Tables.Count > 0 Then
+                    If Not ds Is Nothing AndAlso ds.Tables.Count > 0 Then
 
                         Dim dt As DataTable = ds.Tables(0)
                         ' Row columns: 0 item ID, 1 title, 2 category ID, shown as its category
@@ -303,13 +303,13 @@ Public Class frmSelectDownloadItemIDs
             End Select
 
             Dim sValue As String
+            ' This runs while bFormload is True, so cboDownloaded_SelectedIndexChanged returns
+            ' at once and iIsDownloaded stays 0, matching "View NOT downloaded items only".
+            cboDownloaded.SelectedIndex = 1
             If IO.File.Exists(Application.StartupPath + "\period.bin") Then
                 Dim ds As New IO.StreamReader(Application.StartupPath + "\period.bin")
                 sValue = ds.ReadLine
                 ds.Close()
-                ' This runs while bFormload is True, so cboDownloaded_SelectedIndexChanged returns
-                ' at once and iIsDownloaded stays 0, matching "View NOT downloaded items only".
-                cboDownloaded.SelectedIndex = 1
                 If IsNumeric(sValue) Then
 
                     ' A stored index past the last entry falls back to 4 (30 days). The unsold

@@ -22,7 +22,7 @@ Public Class frmShowMeHowToImport
             Return cResult
         End Get
         Set(ByVal Value As Object)
-            cResult = False
+            cResult = Value
         End Set
     End Property
 

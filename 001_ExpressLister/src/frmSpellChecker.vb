@@ -27,7 +27,8 @@ Public Class frmSpellChecker
             If frmFindAndReplaceInDescBuilder.Visible = True Then
                 frmFindAndReplaceInDescBuilder.Dispose()
             End If
-            Me.Dispose()
+            ' Posted to the main window, so the form is disposed after its modal loop has ended.
+            frmMainForm.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
 
         ElseIf intResult = MsgBoxResult.No Then
             SpellCheck.DictFilePath = ""
@@ -35,7 +36,8 @@ Public Class frmSpellChecker
             If frmFindAndReplaceInDescBuilder.Visible = True Then
                 frmFindAndReplaceInDescBuilder.Dispose()
             End If
-            Me.Dispose()
+            ' Posted to the main window, so the form is disposed after its modal loop has ended.
+            frmMainForm.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
         Else
             ' Cancel keeps the form open, so the find window is made topmost again.
             e.Cancel = True

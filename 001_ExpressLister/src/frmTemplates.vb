@@ -24,8 +24,9 @@ Public Class frmTemplates
     End Sub
 
     Private Sub frmTemplates_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' The default instance reads the file again the next time it is opened.
-        Me.Dispose()
+        ' The default instance reads the file again the next time it is opened. The Dispose is
+        ' posted, so it runs after the modal loop has ended.
+        frmMainForm.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click

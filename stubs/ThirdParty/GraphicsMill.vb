@@ -42,7 +42,8 @@ Namespace Aurigma.GraphicsMill
                 Dim scale As Double = Math.Min(width / source.Width, height / source.Height)
                 Dim w As Integer = Math.Max(1, CInt(Math.Round(source.Width * scale)))
                 Dim h As Integer = Math.Max(1, CInt(Math.Round(source.Height * scale)))
-                Dim thumb As New System.Drawing.Bitmap(w, h, PixelFormat.Format24bppRgb)
+                ' The default 32-bit format: Mono's double-buffered painting draws no 24-bit image.
+                Dim thumb As New System.Drawing.Bitmap(w, h)
                 Using g As Graphics = Graphics.FromImage(thumb)
                     g.InterpolationMode = InterpolationMode.HighQualityBicubic
                     g.Clear(Color.White)

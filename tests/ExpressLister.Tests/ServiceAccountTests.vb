@@ -1,6 +1,6 @@
 ' Tests of the EL2 service stand-in through EL2: users and sign-in, lister versions, fees and keys.
-<Collection("Service")>
 Public Class ServiceAccountTests
+    Implements IClassFixture(Of ServiceFixture)
     Private ReadOnly fx As ServiceFixture
     Private ReadOnly ws As New TorviVioWS_Stage.EL2
 

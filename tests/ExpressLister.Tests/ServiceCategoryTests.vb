@@ -1,6 +1,6 @@
 ' Tests of the EL2 service stand-in through EL2: category version, remapped numbers and the category file.
-<Collection("Service")>
 Public Class ServiceCategoryTests
+    Implements IClassFixture(Of ServiceFixture)
     Private ReadOnly ws As New TorviVioWS_Stage.EL2
 
     Public Sub New(ByVal fx As ServiceFixture)

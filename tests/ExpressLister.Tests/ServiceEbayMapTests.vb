@@ -1,6 +1,6 @@
 ' Tests of the EL2 service stand-in through EL2: the category map from the other marketplace and a user's own choices.
-<Collection("Service")>
 Public Class ServiceEbayMapTests
+    Implements IClassFixture(Of ServiceFixture)
     Private ReadOnly ws As New TorviVioWS_Stage.EL2
 
     Public Sub New(ByVal fx As ServiceFixture)

@@ -1,7 +1,11 @@
 ' Test fixture: runs the EL2 service stand-in (stubs/ELService) for the tests. It copies the built
 ' ELService.exe and its seed files to a fresh temporary folder (so every run starts from the seed
 ' data), starts it under Mono on a free loopback port, points EL2's address setting at it, and
-' kills that process on Dispose. Test classes share one service through <Collection("Service")>.
+' kills that process on Dispose.
+
+' Each test class gets its own stand-in with fresh seed data (IClassFixture), and the classes run
+' one after another: they share the program's folder (sys.bin, UserDat) and its default forms.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Class ServiceFixture
     Implements IDisposable
@@ -95,7 +99,3 @@ Public Class ServiceFixture
 
 End Class
 
-<CollectionDefinition("Service")>
-Public Class ServiceCollection
-    Implements ICollectionFixture(Of ServiceFixture)
-End Class

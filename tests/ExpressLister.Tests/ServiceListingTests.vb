@@ -1,7 +1,7 @@
 ' Tests of the EL2 service stand-in through EL2: upload batch, SubmitItem3, preview lists, downloads,
 ' postage details, list-till-sold and the pictures served under FS_URL.
-<Collection("Service")>
 Public Class ServiceListingTests
+    Implements IClassFixture(Of ServiceFixture)
     Private ReadOnly ws As New TorviVioWS_Stage.EL2
     Private Shared ReadOnly Picture() As Byte = {&HFF, &HD8, &HFF, &HE0, 1, 2, 3, &HFF, &HD9}
 
@@ -56,10 +56,13 @@ Public Class ServiceListingTests
         Assert.False(ws.ELUpload_SetUploadCount("999999", 2))
 
         Dim selling As DataTable = ServiceFixture.ReadCompressed(ws.DownloadSellingItemsPreviewList("YOUR_API_TOKEN", "demo", 86400)).Tables(0)
-        Assert.Equal({liveID}, selling.Rows.Cast(Of DataRow).Select(Function(x) CStr(x(0))).ToArray())
-        Assert.Equal("1003", CStr(selling.Rows(0)(2)))
+        ' Other tests upload as demo too: the batch's items are among the listings, not alone.
+        Dim sellingRow As DataRow = selling.Rows.Cast(Of DataRow).Single(Function(x) CStr(x(0)) = liveID)
+        Assert.Equal("1003", CStr(sellingRow(2)))
+        Assert.DoesNotContain(endedID, selling.Rows.Cast(Of DataRow).Select(Function(x) CStr(x(0))))
         Dim unsold As DataTable = ServiceFixture.ReadCompressed(ws.DownloadUnsoldItemsPreviewList("YOUR_API_TOKEN", "demo", 86400 * 30)).Tables(0)
-        Assert.Equal({endedID}, unsold.Rows.Cast(Of DataRow).Select(Function(x) CStr(x(0))).ToArray())
+        Assert.Contains(endedID, unsold.Rows.Cast(Of DataRow).Select(Function(x) CStr(x(0))))
+        Assert.DoesNotContain(liveID, unsold.Rows.Cast(Of DataRow).Select(Function(x) CStr(x(0))))
 
         Dim item As DataRow = ServiceFixture.ReadCompressed(ws.DownloadItemsByArray("demo_user", liveID)).Tables(0).Rows(0)
         Assert.Equal("demo", CStr(item("Seller")))

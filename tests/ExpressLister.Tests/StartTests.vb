@@ -1,6 +1,6 @@
 ' The program's start: login through the service's sign-in, the user's data store and main window.
-<Collection("Service")>
 Public Class StartTests
+    Implements IClassFixture(Of ServiceFixture)
     Private ReadOnly fx As ServiceFixture
 
     Public Sub New(ByVal fx As ServiceFixture)
