@@ -48,11 +48,12 @@ Public Class ImportTests
     End Sub
 
     ''' <summary>
-    ''' Runs action on the thread of the first visible form of type T once it is enabled, that is
-    ''' once a message box it shows while loading is gone.
+    ''' Runs action on the thread of the first visible form of type T once the message box it
+    ''' shows while loading, starting with message, is answered and the form is enabled again.
     ''' </summary>
-    Private Shared Sub WhenEnabled(Of T As Form)(ByVal action As Action(Of T))
-        WhenVisible(Function(f) TypeOf f Is T AndAlso f.Enabled, Sub(f) f.BeginInvoke(New Action(Sub() action(CType(f, T)))))
+    Private Shared Sub WhenAnswered(Of T As Form)(ByVal message As String, ByVal action As Action(Of T))
+        WhenVisible(Function(f) TypeOf f Is T AndAlso f.Enabled AndAlso Ui.Messages.Any(Function(m) m.StartsWith(message)),
+                    Sub(f) f.BeginInvoke(New Action(Sub() action(CType(f, T)))))
     End Sub
 
     ''' <summary>Acts on the download dialog once its list has loaded (the load pumps messages while it runs).</summary>
@@ -286,7 +287,7 @@ Public Class ImportTests
                End Sub)
     End Sub
 
-    <Fact(Skip:="Not finished: under Mono the Base64 picture fails to load (GDI+ OutOfMemory)")>
+    <Fact>
     Public Sub ImportExpressLister1FileReadsOlderColumnsAndBase64Pictures()
         App.Reset()
         Dim ds As New DataSet
@@ -335,7 +336,7 @@ Public Class ImportTests
                End Sub)
     End Sub
 
-    <Fact(Skip:="Not finished: the category match is still reported incorrect")>
+    <Fact>
     Public Sub ImportCsvAndMatchItsCategories()
         App.Reset()
         For Each f As String In {"EbayMapItems.xml", "catMap.xml", "UserCat.xml"}
@@ -358,7 +359,7 @@ Public Class ImportTests
                    ChooseFile(main.OpenFileDialog1, csv)
                    ' Confirm is refused while a match is incorrect; the user picks a category for
                    ' it in frmTorvivioCat, then confirms.
-                   WhenEnabled(Of frmEbayList)(Sub(f)
+                   WhenAnswered(Of frmEbayList)("Detected 1 incorrect", Sub(f)
                                                    f.btnMap.PerformClick()
                                                    f.dgvMapList.ClearSelection()
                                                    f.dgvMapList.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("EbayCatID").Value) = 99999).Selected = True
@@ -371,7 +372,7 @@ Public Class ImportTests
                                                    End Sub)
                    main.FromEBayToolStripMenuItem.PerformClick()
                    Assert.True(Ui.WaitFor(Function() Ui.Messages.Any(Function(m) m.StartsWith("Match Complete."))))
-                   Assert.True(Ui.WaitFor(Function() Not Application.OpenForms.OfType(Of frmEbayList).Any()))
+                   Assert.True(Ui.WaitFor(Function() Not Application.OpenForms.OfType(Of frmEbayList).Any(Function(f) f.Visible)))
                    Ui.WaitFor(Function() main.dgOverView.Rows.Count = 4 AndAlso CStr(main.dgOverView.Rows(0).Cells("CatID").Value) <> "", 10)
                    Assert.Contains("You have invalid category matches, please edit before proceeding match.", Ui.Messages)
 
