@@ -30,6 +30,9 @@ Public Module Ui
                                 Catch ex As Exception
                                     failure = ex
                                 Finally
+                                    ' A program thread may still be handing work to this thread
+                                    ' (Invoke); it waits for ever once this thread has ended.
+                                    WaitFor(Function() False, 1)
                                     watcher.Stop()
                                     For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                         f.Dispose()
