@@ -895,6 +895,15 @@ Public Class ItemManager
     End Sub
 
     ''' <summary>
+    ''' False for the user's tables that hold no listings: last categories, category version, auto
+    ''' update, activity log, postage details and list-till-sold. True for any other name.
+    ''' </summary>
+    Public Function IsItemTable(ByVal sTableName As String, ByVal sUser As String) As Boolean
+        Return sTableName <> "tbl_LastCat_" + sUser And sTableName <> "CatVer_" + sUser And sTableName <> "AutoUpdate_" + sUser And _
+               sTableName <> "tbl_ActivityLog_" + sUser And sTableName <> "tbl_ItemDetails_" + sUser And sTableName <> "tbl_ListTillSold_" + sUser
+    End Function
+
+    ''' <summary>
     ''' Returns the first table, in dataset order, that holds the item, skipping the user's tbl_OA_
     ''' and postage tables. Returns Nothing when the item is only in tbl_OA_ or nowhere. The recycle
     ''' bin is searched too; the list-till-sold table, which holds only ItemIDs, is not.
@@ -903,7 +912,7 @@ Public Class ItemManager
         Dim mydtString As String = "tbl_OA" + "_" + Login.GetUserName
         For Each dt As DataTable In dsItemMan.Tables
             If dt.TableName.EndsWith(Login.GetUserName) Then
-                If dt.TableName <> "tbl_LastCat_" + Login.GetUserName And dt.TableName <> "CatVer_" + Login.GetUserName And dt.TableName <> "AutoUpdate_" + Login.GetUserName And dt.TableName <> "tbl_ActivityLog_" + Login.GetUserName And dt.TableName <> "tbl_ListTillSold_" + Login.GetUserName And dt.TableName <> "tbl_ItemDetails_" + Login.GetUserName Then
+                If IsItemTable(dt.TableName, Login.GetUserName) Then
                     Dim aRow As DataRow
                     For Each aRow In dt.Rows
                         If anItem.ItemID = aRow("ItemID") And dt.TableName <> mydtString Then
@@ -922,7 +931,7 @@ Public Class ItemManager
     Public Function FindItem(ByVal ItemID As String, ByVal Login As Login) As String
         For Each dt As DataTable In dsItemMan.Tables
             If dt.TableName.EndsWith(Login.GetUserName) Then
-                If dt.TableName <> "tbl_LastCat_" + Login.GetUserName And dt.TableName <> "CatVer_" + Login.GetUserName And dt.TableName <> "AutoUpdate_" + Login.GetUserName And dt.TableName <> "tbl_ActivityLog_" + Login.GetUserName And dt.TableName <> "tbl_ListTillSold_" + Login.GetUserName And dt.TableName <> "tbl_ItemDetails_" + Login.GetUserName Then
+                If IsItemTable(dt.TableName, Login.GetUserName) Then
                     Dim aRow As DataRow
                     For Each aRow In dt.Rows
                         If ItemID = aRow("ItemID") Then
@@ -982,7 +991,7 @@ Public Class ItemManager
         Try
             For Each dt As DataTable In dsItemMan.Tables
                 If dt.TableName.EndsWith(MyLogin.GetUserName) Then
-                    If dt.TableName <> "tbl_LastCat_" + MyLogin.GetUserName And dt.TableName <> "CatVer_" + MyLogin.GetUserName And dt.TableName <> "AutoUpdate_" + MyLogin.GetUserName And dt.TableName <> "tbl_ActivityLog_" + MyLogin.GetUserName And dt.TableName <> "tbl_ItemDetails_" + MyLogin.GetUserName And dt.TableName <> "tbl_ListTillSold_" + MyLogin.GetUserName Then
+                    If IsItemTable(dt.TableName, MyLogin.GetUserName) Then
                         Dim aRow As DataRow
                         For Each aRow In dt.Rows
                             If ItemID = aRow("ItemID") Then
@@ -1088,7 +1097,7 @@ Public Class ItemManager
         Dim x As Integer = 0
         For Each dt In dsItemMan.Tables
             If dt.TableName.EndsWith(Login.GetUserName) Then
-                If dt.TableName <> "tbl_LastCat_" + Login.GetUserName And dt.TableName <> "CatVer_" + Login.GetUserName And dt.TableName <> "AutoUpdate_" + Login.GetUserName And dt.TableName <> "tbl_ActivityLog_" + Login.GetUserName And dt.TableName <> "tbl_ListTillSold_" + Login.GetUserName And dt.TableName <> "tbl_ItemDetails_" + Login.GetUserName Then
+                If IsItemTable(dt.TableName, Login.GetUserName) Then
                     For Each arow In dt.Rows
                         For x = 0 To bnum - 1
                             If itemID(x) = arow("ItemID") Then

@@ -100,15 +100,10 @@ Partial Public Class frmMainForm
                         For Each dr_map As DataRow In ds_map.Tables(0).Rows
                             For Each dt_item As DataTable In im.GetItemMan.Tables
                                 ' A table belongs to the user when its name ends with the user
-                                ' name. The six bookkeeping tables listed are excluded, so only
-                                ' item tables get scanned for CatID.
+                                ' name. Its tables that hold no listings are left out
+                                ' (IsItemTable), so only item tables get scanned for CatID.
                                 If dt_item.TableName.EndsWith(MyLogin.GetUserName) Then
-                                    If dt_item.TableName <> "tbl_LastCat_" & MyLogin.GetUserName And _
-                                       dt_item.TableName <> "CatVer_" & MyLogin.GetUserName And _
-                                       dt_item.TableName <> "AutoUpdate_" & MyLogin.GetUserName And _
-                                       dt_item.TableName <> "tbl_ActivityLog_" & MyLogin.GetUserName And _
-                                       dt_item.TableName <> "tbl_ListTillSold_" & MyLogin.GetUserName And _
-                                       dt_item.TableName <> "tbl_ItemDetails_" & MyLogin.GetUserName Then
+                                    If im.IsItemTable(dt_item.TableName, MyLogin.GetUserName) Then
                                         For Each dr_item As DataRow In dt_item.Rows
                                             ' Both sides go through CStr, so a numeric CatID of
                                             ' 123 matches an OldCatNum of "123".
@@ -229,12 +224,7 @@ Partial Public Class frmMainForm
                             For Each dr_map As DataRow In ds_map.Tables(0).Rows
                                 For Each dt_item As DataTable In im.GetItemMan.Tables
                                     If dt_item.TableName.EndsWith(MyLogin.GetUserName) Then
-                                        If dt_item.TableName <> "tbl_LastCat_" & MyLogin.GetUserName And _
-                                           dt_item.TableName <> "CatVer_" & MyLogin.GetUserName And _
-                                           dt_item.TableName <> "AutoUpdate_" & MyLogin.GetUserName And _
-                                           dt_item.TableName <> "tbl_ActivityLog_" & MyLogin.GetUserName And _
-                                           dt_item.TableName <> "tbl_ListTillSold_" & MyLogin.GetUserName And _
-                                           dt_item.TableName <> "tbl_ItemDetails_" & MyLogin.GetUserName Then
+                                        If im.IsItemTable(dt_item.TableName, MyLogin.GetUserName) Then
                                             For Each dr_item As DataRow In dt_item.Rows
                                                 If CStr(dr_item("CatID")) = CStr(dr_map("OldCatNum")) Then
                                                     dr_item("IsCategorised") = False

@@ -439,10 +439,9 @@ Public Class frmSearch
                 Case 0
                     For Each oTable In oItemMat.GetItemMan.Tables
                         ' Only tables whose names end with the user name are searched, minus the
-                        ' six per-user tables named here. The same filter is repeated in every
-                        ' Case except 2, so a change to the excluded names has to be made in each
-                        ' one.
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        ' per-user tables that hold no listings (ItemManager.IsItemTable). The same
+                        ' filter is used in every Case except 2.
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             ' A DBNull in any column compared below makes CType to String throw.
                             ' The Catch at the end then stops the whole pass, and none of its hits
                             ' reach stkTables. A table that passes the name filter but lacks one
@@ -488,7 +487,7 @@ Public Class frmSearch
                     Next
                 Case 1
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -558,7 +557,7 @@ Public Class frmSearch
                     Next
                 Case 3
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -594,7 +593,7 @@ Public Class frmSearch
                     ' next.
                     Dim IsTitleFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -670,7 +669,7 @@ Public Class frmSearch
                 Case 5
                     Dim IsSubTitleFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -741,7 +740,7 @@ Public Class frmSearch
                 Case 6
                     Dim IsDesFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -814,7 +813,7 @@ Public Class frmSearch
                     Next
                 Case 7
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -847,7 +846,7 @@ Public Class frmSearch
                     Next
                 Case 8
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -880,7 +879,7 @@ Public Class frmSearch
                     Next
                 Case 9
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -914,7 +913,7 @@ Public Class frmSearch
                 Case 10
                     Dim IsRefFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -986,7 +985,7 @@ Public Class frmSearch
                     Next
                 Case 11
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -1019,7 +1018,7 @@ Public Class frmSearch
                 Case 12
                     Dim IsRefFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -1090,7 +1089,7 @@ Public Class frmSearch
                 Case 13
                     Dim IsRefFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
@@ -1161,7 +1160,7 @@ Public Class frmSearch
                 Case 14
                     Dim IsRefFound As Boolean = False
                     For Each oTable In oItemMat.GetItemMan.Tables
-                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And Not oTable.TableName = "tbl_LastCat_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "CatVer_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "AutoUpdate_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ActivityLog_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ItemDetails_" & frmMainForm.Login.GetUserName And Not oTable.TableName = "tbl_ListTillSold_" & frmMainForm.Login.GetUserName Then
+                        If oTable.TableName.EndsWith(frmMainForm.Login.GetUserName) = True And oItemMat.IsItemTable(oTable.TableName, frmMainForm.Login.GetUserName) Then
                             For Each oRow In oTable.Rows
                                 If IsCaseSensitive = False Then
                                     If IsMatchWord = True Then
