@@ -36,6 +36,23 @@ Partial Class frmAddNewItem2
     End Function
 
     ''' <summary>
+    ''' Selects the category sCatTree ("number-->tree") in cbxCat. A category already in the list
+    ''' is found by its number, so it is not added a second time; any other is added at the end.
+    ''' </summary>
+    Friend Sub SelectCategory(ByVal sCatTree As String)
+        Dim sCatNum As String = GetCatNum(sCatTree)
+        Dim i As Integer
+        For i = 0 To cbxCat.Items.Count - 1
+            If GetCatNum(cbxCat.Items(i).ToString) = sCatNum Then
+                cbxCat.SelectedIndex = i
+                Exit Sub
+            End If
+        Next
+        cbxCat.Items.Add(sCatTree)
+        cbxCat.SelectedIndex = cbxCat.Items.Count - 1
+    End Sub
+
+    ''' <summary>
     ''' Shows the message for a code from CheckRequirements or CheckRequirementsForClassifiedAds:
     ''' the caption of the field turns red, the error icon is set beside the field and its tab is
     ''' brought to the front. "0" only clears earlier errors; unknown codes show nothing.
@@ -548,56 +565,31 @@ Partial Class frmAddNewItem2
     End Sub
 
     Public Sub LoadPic1()
-        Try
-            OpenFileDialog1.Filter = "Pictures (*.jpg;*.jpeg;*.gif;*.bmp;*.png)|*.jpg;*.jpeg;*.gif;*.bmp;*.png"
-            OpenFileDialog1.FileName = ""
-            If OpenFileDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                'Load Preview Pictures
-                BitmapViewer1.Bitmap.LoadThumbnail(OpenFileDialog1.FileName, 120, 90)
-                BitmapViewer1b.Bitmap.LoadThumbnail(OpenFileDialog1.FileName, 500, 375)
-
-                cAreFieldsChanged = True
-                cGetPic1FileName = OpenFileDialog1.FileName
-                lblDelPic1.Visible = True
-                lblPic1.Visible = False
-            End If
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        End Try
+        LoadPic(0)
     End Sub
 
     Public Sub LoadPic2()
-        Try
-            OpenFileDialog1.Filter = "Pictures (*.jpg;*.jpeg;*.gif;*.bmp;*.png)|*.jpg;*.jpeg;*.gif;*.bmp;*.png"
-            OpenFileDialog1.FileName = ""
-            If OpenFileDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                'Load Preview Pictures
-                BitmapViewer2.Bitmap.LoadThumbnail(OpenFileDialog1.FileName, 120, 90)
-                BitmapViewer2b.Bitmap.LoadThumbnail(OpenFileDialog1.FileName, 500, 375)
-
-                cAreFieldsChanged = True
-                cGetPic2FileName = OpenFileDialog1.FileName
-                lblDelPic2.Visible = True
-                lblPic2.Visible = False
-            End If
-        Catch ex As Exception
-            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
-        End Try
+        LoadPic(1)
     End Sub
 
     Public Sub LoadPic3()
+        LoadPic(2)
+    End Sub
+
+    ''' <summary>
+    ''' Lets the user choose a picture file for slot i (0 to 2); LoadPictureFiles shows it in the
+    ''' slot's 120x90 and 500x375 viewers.
+    ''' </summary>
+    Private Sub LoadPic(ByVal i As Integer)
         Try
             OpenFileDialog1.Filter = "Pictures (*.jpg;*.jpeg;*.gif;*.bmp;*.png)|*.jpg;*.jpeg;*.gif;*.bmp;*.png"
             OpenFileDialog1.FileName = ""
             If OpenFileDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
-                'Load Preview Pictures
-                BitmapViewer3.Bitmap.LoadThumbnail(OpenFileDialog1.FileName, 120, 90)
-                BitmapViewer3b.Bitmap.LoadThumbnail(OpenFileDialog1.FileName, 500, 375)
-
+                Dim sPics() As String = New String() {"", "", "", "", "", ""}
+                sPics(i * 2) = OpenFileDialog1.FileName
+                sPics(i * 2 + 1) = OpenFileDialog1.FileName
+                LoadPictureFiles(sPics)
                 cAreFieldsChanged = True
-                cGetPic3FileName = OpenFileDialog1.FileName
-                lblDelPic3.Visible = True
-                lblPic3.Visible = False
             End If
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -69,7 +69,6 @@ Partial Public Class frmAddNewItem2
     Public Sub InitData()
         frmWait.Hide()
         cbxCat.Items.Clear()
-        Dim SelectedCatFlag As Boolean
         Dim x As Integer
         Dim a As ArrayList
         a = frmMainForm.GetLastCat
@@ -79,33 +78,9 @@ Partial Public Class frmAddNewItem2
             cbxCat.Items.Add(System.Convert.ToString(b))
         Next
 
-        SelectedCatFlag = False
-
-        If cbxCat.Items.Count > 0 Then
-            If strEditCat <> "" Then
-                Dim k As String = ""
-                k = GetCatNum(strEditCat)
-                ' Compares by category number, so a category already in the recent list is
-                ' selected rather than added a second time.
-                For x = 0 To cbxCat.Items.Count - 1
-                    If GetCatNum(cbxCat.Items(x).ToString) = k Then
-                        SelectedCatFlag = True
-                        Exit For
-                    End If
-                Next
-                If SelectedCatFlag Then
-                    cbxCat.SelectedIndex = x
-                Else
-                    cbxCat.Items.Add(strEditCat)
-                    cbxCat.SelectedIndex = cbxCat.Items.Count - 1
-                End If
-            End If
-        Else
-            ' With no recent categories, the edit category becomes the only entry.
-            If strEditCat <> "" Then
-                cbxCat.Items.Add(strEditCat)
-                cbxCat.SelectedIndex = cbxCat.Items.Count - 1
-            End If
+        ' The edited item's category is selected, and added when it is not a recent one.
+        If strEditCat <> "" Then
+            SelectCategory(strEditCat)
         End If
 
         If Not (EditMode) Then

@@ -45,29 +45,13 @@ Partial Public Class frmMainForm
     End Property
 
     ''' <summary>
-    ''' Opens the item wizard in edit mode on the one listing EditMultipleItems copied.
-    ''' EditRowIndex is the listing's row index in the grid's table, which UpdateSingleItem and
-    ''' FormatDGVDateModified read; the wizard fills itself through ShowEditSingleItemForm.
+    ''' Opens the item wizard in edit mode on the one listing EditMultipleItems copied; the wizard
+    ''' fills itself through ShowEditSingleItemForm.
     ''' </summary>
     Public Sub EditSingleItem()
         Try
-            Dim sItemID As String = CStr(dtSelectedItems.Rows(0).Item("ItemID"))
-            Dim sTable As String = dgOverView.DataSource.ToString
-            Dim dtEdit As DataTable = im.GetItemMan.Tables(sTable)
-            Dim i As Integer
-
-            EditRowIndex = -1
-            For i = 0 To dtEdit.Rows.Count - 1
-                If CStr(dtEdit.Rows(i).Item("ItemID")) = sItemID Then
-                    EditRowIndex = i
-                    Exit For
-                End If
-            Next
-
+            SetEditItem(dgOverView.DataSource.ToString, CStr(dtSelectedItems.Rows(0).Item("ItemID")))
             frmAddNewItem2.Text = "Edit Item"
-            frmAddNewItem2.IsEditMode = True
-            frmAddNewItem2.ItemID = CInt(sItemID)
-            frmAddNewItem2.EditTable = sTable
             frmAddNewItem2.ShowDialog(Me)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
@@ -80,24 +64,33 @@ Partial Public Class frmMainForm
     ''' </summary>
     Public Sub EditNextItem(ByVal sTable As String, ByVal sItemID As String)
         Try
-            Dim dtEdit As DataTable = im.GetItemMan.Tables(sTable)
-            Dim i As Integer
-
-            EditRowIndex = -1
-            For i = 0 To dtEdit.Rows.Count - 1
-                If CStr(dtEdit.Rows(i).Item("ItemID")) = sItemID Then
-                    EditRowIndex = i
-                    Exit For
-                End If
-            Next
-
-            frmAddNewItem2.IsEditMode = True
-            frmAddNewItem2.ItemID = CInt(sItemID)
-            frmAddNewItem2.EditTable = sTable
+            SetEditItem(sTable, sItemID)
             ShowEditSingleItemForm()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Puts the wizard in edit mode on listing sItemID of sTable. EditRowIndex is the listing's row
+    ''' index in that table, which UpdateSingleItem and FormatDGVDateModified read; -1 when the
+    ''' table has no such row.
+    ''' </summary>
+    Private Sub SetEditItem(ByVal sTable As String, ByVal sItemID As String)
+        Dim dtEdit As DataTable = im.GetItemMan.Tables(sTable)
+        Dim i As Integer
+
+        EditRowIndex = -1
+        For i = 0 To dtEdit.Rows.Count - 1
+            If CStr(dtEdit.Rows(i).Item("ItemID")) = sItemID Then
+                EditRowIndex = i
+                Exit For
+            End If
+        Next
+
+        frmAddNewItem2.IsEditMode = True
+        frmAddNewItem2.ItemID = CInt(sItemID)
+        frmAddNewItem2.EditTable = sTable
     End Sub
 
     ''' <summary>
@@ -206,7 +199,7 @@ Partial Public Class frmMainForm
 
                 ' "Y" relists; an entry in the list-till-sold table turns it into list till sold.
                 If CStr(row.Item("AutoRelist")) = "Y" Then
-                    If im.GetItemMan.Tables("tbl_ListTillSold_" & sUser).Select("ItemID = " & sItemID).Length > 0 Then
+                    If im.HasAutoRelistUntilSold(sItemID, MyLogin) Then
                         .rdoListTillSold.Checked = True
                     Else
                         .rdoAutoRelist.Checked = True

@@ -43,13 +43,7 @@ Partial Public Class frmMainForm
                     im.MoveItem(CStr(ItemCopied(i)), sSource, sTarget)
                 Next
             Else
-                Dim sDetailsPath As String = Application.StartupPath & "\UserDat\" & MyLogin.GetUserName & "\Details.xml"
-                Dim dsDetails As New DataSet
-                dsDetails.ReadXml(sDetailsPath, XmlReadMode.ReadSchema)
-                For i = 1 To ItemCopied.Count - 1
-                    CopyItemRow(CStr(ItemCopied(i)), sSource, sTarget, dsDetails.Tables(0))
-                Next
-                dsDetails.WriteXml(sDetailsPath, XmlWriteMode.WriteSchema)
+                CopyItemRows(ItemCopied.GetRange(1, ItemCopied.Count - 1), sSource, sTarget, 1)
             End If
 
             RefreshDataGridView(sTarget)
@@ -60,6 +54,25 @@ Partial Public Class frmMainForm
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Adds iCopies copies of each item of alItemIDs in sSourceTable to sTargetTable through
+    ''' CopyItemRow; Details.xml is read once and written once with all the new descriptions.
+    ''' Returns the number of copies made.
+    ''' </summary>
+    Private Function CopyItemRows(ByVal alItemIDs As ArrayList, ByVal sSourceTable As String, ByVal sTargetTable As String, ByVal iCopies As Integer) As Integer
+        Dim sDetailsPath As String = Application.StartupPath & "\UserDat\" & MyLogin.GetUserName & "\Details.xml"
+        Dim dsDetails As New DataSet
+        dsDetails.ReadXml(sDetailsPath, XmlReadMode.ReadSchema)
+        Dim iCount As Integer = 0
+        For Each sItemID As String In alItemIDs
+            For i As Integer = 1 To iCopies
+                If CopyItemRow(sItemID, sSourceTable, sTargetTable, dsDetails.Tables(0)) Then iCount += 1
+            Next
+        Next
+        dsDetails.WriteXml(sDetailsPath, XmlWriteMode.WriteSchema)
+        Return iCount
+    End Function
 
     ''' <summary>
     ''' Adds a copy of the item sItemID of sSourceTable to sTargetTable under the form's current
@@ -126,13 +139,8 @@ Partial Public Class frmMainForm
         End If
 
         'list till sold
-        Dim dtTillSold As DataTable = im.GetItemMan.Tables("tbl_ListTillSold_" & sUser)
-        If Not dtTillSold Is Nothing Then
-            If dtTillSold.Select("ItemID = " & sItemID).Length > 0 Then
-                Dim drTillSold As DataRow = dtTillSold.NewRow
-                drTillSold("ItemID") = ItemID
-                dtTillSold.Rows.Add(drTillSold)
-            End If
+        If im.HasAutoRelistUntilSold(sItemID, MyLogin) Then
+            im.GetItemMan.Tables("tbl_ListTillSold_" & sUser).Rows.Add(ItemID)
         End If
 
         AutoGenerateID()
@@ -162,16 +170,7 @@ Partial Public Class frmMainForm
                 alItemIDs.Add(CStr(r.Cells("ItemID").Value))
             Next
 
-            Dim sDetailsPath As String = Application.StartupPath & "\UserDat\" & MyLogin.GetUserName & "\Details.xml"
-            Dim dsDetails As New DataSet
-            dsDetails.ReadXml(sDetailsPath, XmlReadMode.ReadSchema)
-            Dim iCount As Integer = 0
-            For Each sItemID As String In alItemIDs
-                For i As Integer = 1 To iCopies
-                    If CopyItemRow(sItemID, sTable, sTable, dsDetails.Tables(0)) Then iCount += 1
-                Next
-            Next
-            dsDetails.WriteXml(sDetailsPath, XmlWriteMode.WriteSchema)
+            Dim iCount As Integer = CopyItemRows(alItemIDs, sTable, sTable, iCopies)
 
             RefreshDataGridView(sTable)
             HideColsMappedTable()

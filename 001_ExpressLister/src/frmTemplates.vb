@@ -74,20 +74,7 @@ Public Class frmTemplates
             ' price and duration boxes set below.
             Dim sCatTree As String = GetText(dr, "CatTree")
             If sCatTree.Contains("-->") Then
-                Dim sCatNum As String = .GetCatNum(sCatTree)
-                Dim i As Integer
-                Dim iFound As Integer = -1
-                For i = 0 To .cbxCat.Items.Count - 1
-                    If .GetCatNum(.cbxCat.Items(i).ToString) = sCatNum Then
-                        iFound = i
-                        Exit For
-                    End If
-                Next
-                If iFound < 0 Then
-                    .cbxCat.Items.Add(sCatTree)
-                    iFound = .cbxCat.Items.Count - 1
-                End If
-                .cbxCat.SelectedIndex = iFound
+                .SelectCategory(sCatTree)
             End If
 
             .txtTitle.Text = GetText(dr, "Title")
