@@ -54,7 +54,7 @@ Friend Module MadeItems
     End Function
 
     ''' <summary>Runs action once on the first visible form that fits, checked by a timer of the UI thread.</summary>
-    Private Sub WhenVisible(ByVal fits As Func(Of Form, Boolean), ByVal action As Action(Of Form))
+    Public Sub WhenVisible(ByVal fits As Func(Of Form, Boolean), ByVal action As Action(Of Form))
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso fits(x))

@@ -38,7 +38,7 @@ Public Class FolderTests
                    Assert.Null(main.ItemMan.GetItemMan.Tables("Table" & CStr(games.Tag) & "_demo"))
                    Assert.Equal(1, Rows(main, "tbl_RecycleBin_demo", id))
                End Sub)
-        Assert.Equal(1, Saved().Tables("tbl_RecycleBin_demo").Rows.Count)
+        Assert.Equal(1, ItemSteps.Saved().Tables("tbl_RecycleBin_demo").Rows.Count)
 
         Ui.Run(Sub()
                    Dim main As frmMainForm = App.Start("demo", "demo123")
@@ -75,7 +75,7 @@ Public Class FolderTests
                    Assert.Contains("\Pics\" & newId & "\" & newId & "_1.jpg", CStr(copy("PicData1")))
                    Assert.Equal(250, main.ItemMan.GetItemMan.Tables("tbl_ItemDetails_demo").Select("ItemID = " & newId)(0)("Weight"))
                End Sub)
-        Assert.Equal(1, Saved().Tables("tbl_OA_demo").Rows.Count)
+        Assert.Equal(1, ItemSteps.Saved().Tables("tbl_OA_demo").Rows.Count)
     End Sub
 
     <Fact>
@@ -161,7 +161,7 @@ Public Class FolderTests
                    Assert.False(Directory.Exists(PicFolder(b)))
                    Assert.Equal(0, main.dgOverView.Rows.Count)
                End Sub)
-        Dim ds As DataSet = Saved()
+        Dim ds As DataSet = ItemSteps.Saved()
         Assert.Equal(0, ds.Tables("tbl_RecycleBin_demo").Rows.Count)
         Assert.Equal(2, ds.Tables("tbl_OA_demo").Rows.Count)
     End Sub
@@ -220,7 +220,7 @@ Public Class FolderTests
                    Assert.Equal({"Uploaded 2 items", "Renewed 1 item"}, main.lvActLog.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
                    Assert.Equal({1, 3}, main.ItemMan.GetItemMan.Tables("tbl_ActivityLog_demo").Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ActID"))))
                    main.SaveToolStripButton.PerformClick()
-                   Assert.Equal(2, Saved().Tables("tbl_ActivityLog_demo").Rows.Count)
+                   Assert.Equal(2, ItemSteps.Saved().Tables("tbl_ActivityLog_demo").Rows.Count)
                    main.EmptyActivityLogToolStripMenuItem.PerformClick()
                    Assert.Equal(0, main.lvActLog.Items.Count)
                    Assert.Equal(0, main.ItemMan.GetItemMan.Tables("tbl_ActivityLog_demo").Rows.Count)
@@ -302,10 +302,6 @@ Public Class FolderTests
         ds.ReadXml(Path.Combine(App.Folder, "UserDat", "demo", "Details.xml"), XmlReadMode.ReadSchema)
         Dim dr() As DataRow = ds.Tables(0).Select("ItemID = " & id)
         Return If(dr.Length = 0, "", CStr(dr(0)("Detail")))
-    End Function
-
-    Private Shared Function Saved() As DataSet
-        Return New XMLEncryptor("ENCRYPTION_KEY", "ENCRYPTION_SALT").ReadEncryptedXML(Path.Combine(App.Folder, "sys.bin"))
     End Function
 
 #End Region

@@ -16,37 +16,6 @@ Public Class ImportTests
 
 #Region "Helpers"
 
-    ''' <summary>Runs action once on the first visible form that fits, checked by a timer of the UI thread.</summary>
-    Private Shared Sub WhenVisible(ByVal fits As Func(Of Form, Boolean), ByVal action As Action(Of Form))
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso fits(x))
-                               If f Is Nothing Then Exit Sub
-                               t.Stop()
-                               action(f)
-                           End Sub
-        t.Start()
-    End Sub
-
-    ''' <summary>Answers the next showing of a file dialog with a file name, as a user types it and presses Open/Save.</summary>
-    Private Shared Sub ChooseFile(ByVal dlg As FileDialog, ByVal file As String)
-        Dim form As Form = CType(GetType(CommonDialog).GetField("form", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), Form)
-        WhenVisible(Function(f) f Is form,
-                    Sub(f)
-                        CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), ComboBox).Text = file
-                        CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg), Button).PerformClick()
-                    End Sub)
-    End Sub
-
-    ''' <summary>Types text into the next input box with this title and presses OK.</summary>
-    Private Shared Sub AnswerInputBox(ByVal title As String, ByVal text As String)
-        WhenVisible(Function(f) f.Text = title,
-                    Sub(f)
-                        f.Controls.OfType(Of TextBox).First().Text = text
-                        CType(f.AcceptButton, Button).PerformClick()
-                    End Sub)
-    End Sub
-
     ''' <summary>
     ''' Runs action on the thread of the first visible form of type T once the message box it
     ''' shows while loading, starting with message, is answered and the form is enabled again.
@@ -256,7 +225,7 @@ Public Class ImportTests
 
         Ui.Run(Sub()
                    Dim main As frmMainForm = App.Start("demo", "demo123")
-                   ChooseFile(main.OpenFileDialog1, items)
+                   AnswerFileDialog(items)
                    main.ExpressListerVer20ToolStripMenuItem.PerformClick()
                    Assert.True(Ui.WaitFor(Function() Ui.Messages.Contains("Import complete!")))
 
@@ -276,10 +245,10 @@ Public Class ImportTests
                    Dim missing As frmMissingImage = Application.OpenForms.OfType(Of frmMissingImage).Single()
                    Assert.Equal("Brass lamp", missing.lvMissingImg.Items(0).Text)
                    Assert.Equal("Image not found: gone.jpg", missing.lvMissingImg.Items(0).SubItems(1).Text)
-                   ChooseFile(missing.SaveFileDialog1, list)
+                   AnswerFileDialog(list)
                    missing.btnSave.PerformClick()
                    missing.Close()
-                   ChooseFile(main.OpenFileDialog1, list)
+                   AnswerFileDialog(list)
                    main.ImageMissingItemsToolStripMenuItem.PerformClick()
                    Dim reopened As frmMissingImage = Application.OpenForms.OfType(Of frmMissingImage).Single(Function(f) f.Visible)
                    Assert.Equal("Brass lamp", reopened.lvMissingImg.Items(0).Text)
@@ -300,7 +269,7 @@ Public Class ImportTests
         Ui.Run(Sub()
                    Dim main As frmMainForm = App.Start("demo", "demo123")
                    Ui.WhenShown(Of frmHowToImportEL1)(Sub(f) f.btnOK.PerformClick())
-                   ChooseFile(main.OpenFileDialog1, items)
+                   AnswerFileDialog(items)
                    main.ExpressListerV1xxToolStripMenuItem.PerformClick()
                    Assert.True(Ui.WaitFor(Function() Ui.Messages.Contains("Import complete!")))
 
@@ -325,11 +294,11 @@ Public Class ImportTests
         File.WriteAllText(notes, "no items")
         Ui.Run(Sub()
                    Dim main As frmMainForm = App.Start("demo", "demo123")
-                   ChooseFile(main.OpenFileDialog1, notes)
+                   AnswerFileDialog(notes)
                    main.ExpressListerVer20ToolStripMenuItem.PerformClick()
                    Assert.Contains("Sorry, this is not xml format file! Please try again!", Ui.Messages)
                    Ui.WhenShown(Of frmShowMeHowToImport)(Sub(f) f.btnOK.PerformClick())
-                   ChooseFile(main.OpenFileDialog1, notes)
+                   AnswerFileDialog(notes)
                    main.FromEBayToolStripMenuItem.PerformClick()
                    Assert.Contains("Sorry, this is not csv format file! Please try again!", Ui.Messages)
                    Assert.Empty(main.tvItemMan.Nodes(0).Nodes)
@@ -356,7 +325,7 @@ Public Class ImportTests
         Ui.Run(Sub()
                    Dim main As frmMainForm = App.Start("demo", "demo123")
                    Ui.WhenShown(Of frmShowMeHowToImport)(Sub(f) f.btnOK.PerformClick())
-                   ChooseFile(main.OpenFileDialog1, csv)
+                   AnswerFileDialog(csv)
                    ' Confirm is refused while a match is incorrect; the user picks a category for
                    ' it in frmTorvivioCat, then confirms.
                    WhenAnswered(Of frmEbayList)("Detected 1 incorrect", Sub(f)

@@ -35,7 +35,7 @@ Public Class ItemTests
                            w.chkNational.Checked = True
                            w.chkPaypal.Checked = True
                            w.btnNext.PerformClick()
-                           ItemSteps.AnswerFileDialog(ItemSteps.PictureFile("local.jpg"))
+                           AnswerFileDialog(ItemSteps.PictureFile("local.jpg"))
                            ItemSteps.Click(w.lblPic1)
                            w.txtURL2.Text = sPicUrl
                            w.btnLoadURL2.PerformClick()
@@ -237,7 +237,7 @@ Public Class ItemTests
                            ItemSteps.FillRequired(w, "Oak chair", 0)
                            w.btnNext.PerformClick()
                            w.txtDesc.Text = "Template text"
-                           ItemSteps.AnswerFileDialog(ItemSteps.PictureFile("tpl.jpg"))
+                           AnswerFileDialog(ItemSteps.PictureFile("tpl.jpg"))
                            ItemSteps.Click(w.lblPic1)
                            Ui.WhenShown(Of frmSaveItemTemplate)(ItemSteps.Guarded(Of frmSaveItemTemplate)(
                                Sub(t)
@@ -282,7 +282,7 @@ Public Class ItemTests
                    Dim main As frmMainForm = App.Start("demo", "demo123")
                    Dim id As Integer = ItemSteps.MakeItem(main, "Oak chair", 0)
                    ItemSteps.SelectRows(main, id)
-                   ItemSteps.AnswerFileDialog(sBrowser)
+                   AnswerFileDialog(sBrowser)
                    main.ChooseABrowserToolStripMenuItem.PerformClick()
                    Assert.True(Ui.WaitFor(Function() File.Exists(sRecord), 20))
                    ' The named browsers are not on this machine: the page is written, the start fails.
@@ -391,21 +391,6 @@ Friend NotInheritable Class ItemSteps
 
     Public Shared Sub KeyDown(ByVal ctl As Control, ByVal key As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(ctl, {New KeyEventArgs(key)})
-    End Sub
-
-    ''' <summary>
-    ''' The next file dialog (Mono shows it as a form) gets sPath typed as its file name and Open.
-    ''' </summary>
-    Public Shared Sub AnswerFileDialog(ByVal sPath As String)
-        Dim t As New Timer With {.Interval = 50}
-        AddHandler t.Tick, Sub()
-                               Dim d As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.GetType.Name = "DialogForm")
-                               If d Is Nothing Then Exit Sub
-                               t.Stop()
-                               d.Controls.OfType(Of ComboBox).First(Function(c) c.GetType Is GetType(ComboBox) AndAlso c.Text = "").Text = sPath
-                               d.Controls.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
-                           End Sub
-        t.Start()
     End Sub
 
     ''' <summary>In the category picker: a click on the category's node, Save this category, Select.</summary>
