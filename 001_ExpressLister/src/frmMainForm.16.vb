@@ -316,6 +316,7 @@ Partial Public Class frmMainForm
     Public Sub DisplayScheduleStartTime(ByVal strTableName As String)
         Try
             Dim CellStartTime As DataGridViewCell
+            Dim sShow As String
             Dim CurrentDateTime As DateTime = New DateTime()
             ' Now is read once, so every row is compared against the same instant.
             CurrentDateTime = DateTime.Now
@@ -339,52 +340,29 @@ Partial Public Class frmMainForm
                         ' gives ASAP. At 10:05:30.500, the seconds are equal, so it falls through
                         ' to the date text.
                         If CurrentDateTime.Year > ListItemStartTime.Year Then
-                            ' The row's own cell gets a new style whose Format is the text to
-                            ' show. Assigning a new cell would, under Mono, insert it and shift
-                            ' the cells after it, and there the row's cells share their template's
-                            ' style, so the style is replaced rather than changed.
-                            CellStartTime = dgvr.Cells("StartTime")
-                            CellStartTime.Style = New DataGridViewCellStyle()
-                            CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                            CellStartTime.ValueType = Type.GetType("System.String")
-                            CellStartTime.Style.Format = "ASAP"
+                            sShow = "ASAP"
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month > ListItemStartTime.Month Then
-                            CellStartTime = dgvr.Cells("StartTime")
-                            CellStartTime.Style = New DataGridViewCellStyle()
-                            CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                            CellStartTime.ValueType = Type.GetType("System.String")
-                            CellStartTime.Style.Format = "ASAP"
+                            sShow = "ASAP"
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month = ListItemStartTime.Month And CurrentDateTime.Day > ListItemStartTime.Day Then
-                            CellStartTime = dgvr.Cells("StartTime")
-                            CellStartTime.Style = New DataGridViewCellStyle()
-                            CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                            CellStartTime.ValueType = Type.GetType("System.String")
-                            CellStartTime.Style.Format = "ASAP"
+                            sShow = "ASAP"
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month = ListItemStartTime.Month And CurrentDateTime.Day = ListItemStartTime.Day And CurrentDateTime.Hour > ListItemStartTime.Hour Then
-                            CellStartTime = dgvr.Cells("StartTime")
-                            CellStartTime.Style = New DataGridViewCellStyle()
-                            CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                            CellStartTime.ValueType = Type.GetType("System.String")
-                            CellStartTime.Style.Format = "ASAP"
+                            sShow = "ASAP"
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month = ListItemStartTime.Month And CurrentDateTime.Day = ListItemStartTime.Day And CurrentDateTime.Hour = ListItemStartTime.Hour And CurrentDateTime.Minute > ListItemStartTime.Minute Then
-                            CellStartTime = dgvr.Cells("StartTime")
-                            CellStartTime.Style = New DataGridViewCellStyle()
-                            CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                            CellStartTime.ValueType = Type.GetType("System.String")
-                            CellStartTime.Style.Format = "ASAP"
+                            sShow = "ASAP"
                         ElseIf CurrentDateTime.Year = ListItemStartTime.Year And CurrentDateTime.Month = ListItemStartTime.Month And CurrentDateTime.Day = ListItemStartTime.Day And CurrentDateTime.Hour = ListItemStartTime.Hour And CurrentDateTime.Minute = ListItemStartTime.Minute And CurrentDateTime.Second > ListItemStartTime.Second Then
-                            CellStartTime = dgvr.Cells("StartTime")
-                            CellStartTime.Style = New DataGridViewCellStyle()
-                            CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                            CellStartTime.ValueType = Type.GetType("System.String")
-                            CellStartTime.Style.Format = "ASAP"
+                            sShow = "ASAP"
                         Else
-                            CellStartTime = dgvr.Cells("StartTime")
-                            CellStartTime.Style = New DataGridViewCellStyle()
-                            CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                            CellStartTime.ValueType = Type.GetType("System.String")
-                            CellStartTime.Style.Format = CDate(dr.Item("StartTime")).ToString("dd/MM/yyyy HH:mm:ss")
+                            sShow = CDate(dr.Item("StartTime")).ToString("dd/MM/yyyy HH:mm:ss")
                         End If
+                        ' The row's own cell gets a new style whose Format is the text to show.
+                        ' Assigning a new cell would, under Mono, insert it and shift the cells
+                        ' after it, and there the row's cells share their template's style, so the
+                        ' style is replaced rather than changed.
+                        CellStartTime = dgvr.Cells("StartTime")
+                        CellStartTime.Style = New DataGridViewCellStyle()
+                        CellStartTime.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
+                        CellStartTime.ValueType = Type.GetType("System.String")
+                        CellStartTime.Style.Format = sShow
                         ' Only the first data row with this ID is used.
                         Exit For
                     End If
