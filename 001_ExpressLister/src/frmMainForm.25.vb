@@ -222,9 +222,8 @@ Partial Public Class frmMainForm
             sw.WriteLine(sLine)
 
             For Each dr As DataRow In GetRowsToExport(dtSource, all)
-                Dim sDetail As String = ""
-                Dim drFound() As DataRow = dsDetails.Tables(0).Select("ItemID = " & dr("ItemID"))
-                If drFound.Length > 0 Then sDetail = drFound(0)("Detail").ToString
+                Dim sDetail As String = DetailOf(dsDetails.Tables(0), dr("ItemID")).ToString
+                Dim drFound() As DataRow
                 Dim drPostage As DataRow = Nothing
                 If Not dtPostage Is Nothing Then
                     drFound = dtPostage.Select("ItemID = " & dr("ItemID"))
@@ -316,23 +315,9 @@ Partial Public Class frmMainForm
 
                             For Each dr As DataRow In dt.Rows
 
-                                Dim drArray() As DataRow
-
-                                ' The filter text is built from the value, for example "ItemID =
-                                ' 1234". Only the first matching detail row is used, and with no
-                                ' match Detail becomes "".
-                                drArray = dsDetails.Tables(0).Select("ItemID = " & dr("ItemID"))
-
-                                If drArray.Length > 0 Then
-
-                                    dr("Detail") = drArray(0)("Detail")
-
-                                Else
-
-                                    dr("Detail") = ""
-
-                                End If
-
+                                ' Only the first matching detail row is used, and with no match
+                                ' Detail becomes "".
+                                dr("Detail") = DetailOf(dsDetails.Tables(0), dr("ItemID"))
 
                             Next
 

@@ -116,14 +116,9 @@ Partial Public Class frmMainForm
         dtTarget.Rows.Add(drNew)
 
         'description
-        Dim drDesc() As DataRow = dtDetail.Select("ItemID = " & sItemID)
         Dim drNewDesc As DataRow = dtDetail.NewRow
         drNewDesc("ItemID") = ItemID
-        If drDesc.Length > 0 Then
-            drNewDesc("Detail") = drDesc(0)("Detail")
-        Else
-            drNewDesc("Detail") = ""
-        End If
+        drNewDesc("Detail") = DetailOf(dtDetail, sItemID)
         dtDetail.Rows.Add(drNewDesc)
 
         'postage details
@@ -688,12 +683,7 @@ Partial Public Class frmMainForm
             dsDetails.ReadXml(DetailFile, XmlReadMode.ReadSchema)
             If dtExport.Columns.Contains("Detail") Then
                 For Each dr As DataRow In dtExport.Rows
-                    Dim drArray() As DataRow = dsDetails.Tables(0).Select("ItemID = " & dr("ItemID"))
-                    If drArray.Length > 0 Then
-                        dr("Detail") = drArray(0)("Detail")
-                    Else
-                        dr("Detail") = ""
-                    End If
+                    dr("Detail") = DetailOf(dsDetails.Tables(0), dr("ItemID"))
                 Next
             End If
 
@@ -723,6 +713,16 @@ Partial Public Class frmMainForm
             Next
         End If
         Return alRows
+    End Function
+
+    ''' <summary>
+    ''' The description dtDetail (the table of Details.xml) holds for the item: the Detail of the
+    ''' first row with its ItemID, "" when there is none.
+    ''' </summary>
+    Private Function DetailOf(ByVal dtDetail As DataTable, ByVal oItemID As Object) As Object
+        Dim drFound() As DataRow = dtDetail.Select("ItemID = " & oItemID)
+        If drFound.Length > 0 Then Return drFound(0)("Detail")
+        Return ""
     End Function
 
     ''' <summary>
@@ -892,12 +892,7 @@ Partial Public Class frmMainForm
                             drView("Pic" & iPic) = dr("PicData" & iPic).ToString
                         End If
                     Next
-                    Dim drDetail() As DataRow = dsDetails.Tables(0).Select("ItemID = " & dr("ItemID"))
-                    If drDetail.Length > 0 Then
-                        drView("Detail") = drDetail(0)("Detail").ToString
-                    Else
-                        drView("Detail") = ""
-                    End If
+                    drView("Detail") = DetailOf(dsDetails.Tables(0), dr("ItemID")).ToString
                     dtView.Rows.Add(drView)
                 Next
             End If
