@@ -17,14 +17,17 @@ Public Class frmLogin
             Exit Sub
         End If
         Try
-            Dim NewLogin As New Login(sUserName, txtPassword.Text, True)
-            Dim sHashed As String = NewLogin.GetHashedPassword(txtPassword.Text)
             Dim im As ItemManager = frmMainForm.ItemMan
             Dim dtUsers As DataTable = im.GetItemMan.Tables("tbl_Users")
             Dim drUser As DataRow = Nothing
             For Each dr As DataRow In dtUsers.Rows
-                If CStr(dr("UN")) = sUserName Then drUser = dr
+                ' The name is matched ignoring case, as the service's sign-in and the user's
+                ' tables are; the user goes on under the stored spelling.
+                If String.Equals(CStr(dr("UN")), sUserName, StringComparison.OrdinalIgnoreCase) Then drUser = dr
             Next
+            If drUser IsNot Nothing Then sUserName = CStr(drUser("UN"))
+            Dim NewLogin As New Login(sUserName, txtPassword.Text, True)
+            Dim sHashed As String = NewLogin.GetHashedPassword(txtPassword.Text)
 
             If drUser IsNot Nothing Then
                 If CStr(drUser("PWD")) <> sHashed Then

@@ -335,6 +335,7 @@ Partial Class frmMainForm
                 If bIsValidListerUser = True Then
                     ' The category version check runs on its own thread while WaitingForm is
                     ' shown.
+                    DownloadComplete = False
                     thd = New System.Threading.Thread(AddressOf AutoUpdate_CheckCatVer2)
                     thd.Start()
                     WaitingForm()

@@ -585,8 +585,8 @@ Partial Public Class frmMainForm
 
     ''' <summary>
     ''' The modal form shown while the category update (AutoUpdate_CheckCatVer2) runs; the thread
-    ''' writes to lblStatus and closes it through DoDisposeWaitingDownloadForm. Cancel goes through
-    ''' DoCancelDownload.
+    ''' writes to lblStatus and closes it through DoDisposeWaitingDownloadForm, and it ends once
+    ''' DownloadComplete is True. Cancel goes through DoCancelDownload.
     ''' </summary>
     Sub WaitingForm()
         Try
@@ -631,6 +631,16 @@ Partial Public Class frmMainForm
 
             AddHandler Me.btnCancelDownload.Click, AddressOf btnCancelDownload_Click
             AddHandler frmWaiting.FormClosing, New FormClosingEventHandler(AddressOf frmWaiting_FormClosing)
+
+            ' The check sets DownloadComplete on every path, failures included; the dialog ends then.
+            Dim tmrComplete As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler tmrComplete.Tick, Sub()
+                                             If DownloadComplete Then
+                                                 tmrComplete.Dispose()
+                                                 CloseWaitingDownloadForm()
+                                             End If
+                                         End Sub
+            tmrComplete.Start()
 
             If frmWaiting.Visible = False Then
                 frmWaiting.ShowDialog(Me)

@@ -74,6 +74,15 @@ Public Class ServiceFixture
         Throw New FileNotFoundException("ELService.exe not built")
     End Function
 
+    ''' <summary>An address on a loopback port that nothing listens on: the service unreachable.</summary>
+    Public Shared Function UnreachableUrl() As String
+        Dim probe As New TcpListener(IPAddress.Loopback, 0)
+        probe.Start()
+        Dim closedPort As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
+        probe.Stop()
+        Return "http://127.0.0.1:" & closedPort & "/EL2.asmx"
+    End Function
+
     ''' <summary>Reads a compressed answer as the program does (XMLConverter.Decompress, then ASCII text into ReadXml).</summary>
     Public Shared Function ReadCompressed(ByVal data() As Byte) As DataSet
         Dim xml As New MemoryStream

@@ -47,4 +47,47 @@ Public Class StartTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub KnownUserWorksOfflineWhenTheServiceIsDown()
+        App.Reset()
+        Ui.Run(Sub() App.Start("demo", "demo123"))
+        Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = ServiceFixture.UnreachableUrl()
+        Try
+            Ui.Run(Sub()
+                       Dim main As frmMainForm = ExpressLister.My.MyProject.Forms.frmMainForm
+                       ' A user still waiting after 20 s cancels the check.
+                       Dim cancel As New System.Windows.Forms.Timer With {.Interval = 20000}
+                       AddHandler cancel.Tick, Sub()
+                                                   cancel.Stop()
+                                                   If main.btnCancelDownload.Visible Then main.btnCancelDownload.PerformClick()
+                                               End Sub
+                       cancel.Start()
+                       App.Start("demo", "demo123")
+                       cancel.Stop()
+                       Assert.True(main.Enabled)
+                       Assert.True(Ui.WaitFor(Function() main.TurnOffAutoUpdateToolStripMenuItem.Enabled AndAlso main.dgOverView.Enabled, 5))
+                       Assert.Equal("tbl_OA_demo", main.dgOverView.DataSource.ToString)
+                       main.TurnOffAutoUpdateToolStripMenuItem.PerformClick()
+                       Assert.Equal("Turn On Auto Update", main.TurnOffAutoUpdateToolStripMenuItem.Text)
+                   End Sub)
+        Finally
+            Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = fx.Url
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub KnownUserNameTypedInAnotherCaseIsThatUser()
+        App.Reset()
+        Ui.Run(Sub() App.Start("demo", "demo123"))
+        Ui.Run(Sub()
+                   App.Start("DEMO", "wrong")
+                   Assert.Contains("The password is incorrect. Please try again.", Ui.Messages)
+               End Sub)
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("DEMO", "demo123")
+                   Assert.Equal("User: demo", main.ToolStripStatusLabel1.Text)
+                   Assert.Equal(1, main.ItemMan.GetItemMan.Tables("tbl_Users").Rows.Count)
+               End Sub)
+    End Sub
+
 End Class

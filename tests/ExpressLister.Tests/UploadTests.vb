@@ -295,11 +295,7 @@ Public Class UploadTests
                    main.SelectedItemsToolStripMenuItem3.PerformClick()
                    Assert.Equal("Service not available at the moment! Please try again later", Ui.Messages.Last())
 
-                   Dim probe As New TcpListener(IPAddress.Loopback, 0)
-                   probe.Start()
-                   Dim closedPort As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
-                   probe.Stop()
-                   Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = "http://127.0.0.1:" & closedPort & "/EL2.asmx"
+                   Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = ServiceFixture.UnreachableUrl()
                    Try
                        For Each entry As ToolStripMenuItem In {main.SelectedItemsToolStripMenuItem3, main.AllItemsToolStripMenuItem3}
                            Ui.Messages.Clear()
