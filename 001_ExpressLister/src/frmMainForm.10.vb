@@ -345,6 +345,23 @@ Partial Public Class frmMainForm
         Me.lvActLog.Items.Add(lvItem)
     End Sub
 
+    ''' <summary>
+    ''' Records an activity: a row in the user's log table and its entry in the list, added
+    ''' through UpdateActivity when a worker thread calls.
+    ''' </summary>
+    Sub RecordActivity(ByVal sAction As String)
+        MaxActID = MaxActID + 1
+        Dim dr As DataRow = im.GetItemMan.Tables("tbl_ActivityLog_" & MyLogin.GetUserName).Rows.Add(MaxActID, Now, sAction)
+        Dim lvItem As New ListViewItem(CStr(dr("OnDate")))
+        lvItem.SubItems.Add(sAction)
+        lvItem.Tag = dr("ActID")
+        If Me.lvActLog.InvokeRequired Then
+            Me.Invoke(New UpdateActivity(AddressOf AddActivity), lvItem)
+        Else
+            AddActivity(lvItem)
+        End If
+    End Sub
+
     Sub AddTreeNode(ByVal NewNode As TreeNode)
         Me.tvItemMan.TopNode.Nodes.Add(NewNode)
         ' Selecting the node scrolls it into view and raises the tree's selection events.

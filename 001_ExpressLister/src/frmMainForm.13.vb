@@ -379,6 +379,7 @@ Partial Public Class frmMainForm
                     End If
                     el.WriteToErrorLog("1. End uploading at time:" & DateTime.Now.ToString, "", "")
 
+                    RecordActivity("Upload completed!")
                     ' The message box blocks this thread, so the grid is rebound only after the
                     ' user dismisses it.
                     MsgBox("Upload completed!", MsgBoxStyle.Information, "Express Lister")

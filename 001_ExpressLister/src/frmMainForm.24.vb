@@ -414,6 +414,7 @@ Partial Public Class frmMainForm
                 Catch ex As Exception
 
                 End Try
+                RecordActivity("Download " + sDownloadType + " items complete!")
                 If countBuyNowOnly <= 0 Then
                     MsgBox("Download " + sDownloadType + " items complete!", MsgBoxStyle.Information, "Express Lister")
                 Else

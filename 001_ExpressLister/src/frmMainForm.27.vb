@@ -536,6 +536,7 @@ Partial Public Class frmMainForm
 
         End Try
 
+        RecordActivity(sMessage)
         MsgBox(sMessage, MsgBoxStyle.Information, "Express Lister")
 
         Try

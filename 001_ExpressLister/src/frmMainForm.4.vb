@@ -277,6 +277,20 @@ Partial Public Class frmMainForm
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Every showing of a folder or list paints its rows. A row whose item is not valid or not
+    ''' categorised, and that no code has coloured yet, is shown blue; FormatDGVDateModified
+    ''' turns it white again.
+    ''' </summary>
+    Private Sub dgOverView_RowPrePaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPrePaintEventArgs) Handles dgOverView.RowPrePaint
+        Dim dgvr As DataGridViewRow = dgOverView.Rows(e.RowIndex)
+        If dgvr.DefaultCellStyle.BackColor.IsEmpty Then
+            If Not Convert.ToBoolean(dgvr.Cells("IsValid").Value) Or Not Convert.ToBoolean(dgvr.Cells("IsCategorised").Value) Then
+                dgvr.DefaultCellStyle.BackColor = Color.LightBlue
+            End If
+        End If
+    End Sub
+
     Private Sub tvItemMan_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles tvItemMan.NodeMouseClick
         Dim dt As DataTable
         Dim TableName As String

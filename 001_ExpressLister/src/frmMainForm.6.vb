@@ -244,6 +244,9 @@ Partial Public Class frmMainForm
                    MsgBoxStyle.Information, "Express Lister")
                 End If
             End If
+            ' The grid still holds the rows as mapped before the check; mapped again, the flagged
+            ' ones show.
+            If HasCatUpdate Then Me.Invoke(New ChangeDataSource(AddressOf RefreshDataGridView), dgOverView.DataSource.ToString)
 
             DownloadComplete = True
 

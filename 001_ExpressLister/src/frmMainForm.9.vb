@@ -1668,6 +1668,7 @@ Partial Public Class frmMainForm
             End Try
 
             'Inform user of completion
+            RecordActivity("Import complete!")
             MsgBox("Import complete!", MsgBoxStyle.Information, "Express Lister")
 
             'load dgv

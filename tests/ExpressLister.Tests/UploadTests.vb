@@ -310,6 +310,37 @@ Public Class UploadTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub AnUploadAndAnImportAreRecordedInTheActivityLog()
+        App.Reset()
+        Dim items As String = TempFile("items.xml")
+        Dim ds As New DataSet("Items")
+        Dim t As DataTable = ds.Tables.Add("Table3_olduser")
+        t.Columns.Add("Title") : t.Columns.Add("ItemID", GetType(Integer))
+        t.Rows.Add("Imported brass lamp", 7)
+        ds.WriteXml(items, XmlWriteMode.WriteSchema)
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("newseller", "new123")
+                   main.ShowFee = False
+                   Add(main, NewItem(main, "Oak stool", "1002"))
+                   ShowList(main, 0)
+                   SelectRows(main, "Oak stool")
+                   Ui.WhenShown(Of frmListingPolicy)(Sub(f) f.btnAccept.PerformClick())
+                   main.SelectedItemsToolStripMenuItem3.PerformClick()
+                   Assert.True(Ui.WaitFor(Function() Ui.Messages.Contains("Upload completed!")))
+                   Settle()
+                   AnswerFileDialog(items)
+                   main.ExpressListerVer20ToolStripMenuItem.PerformClick()
+                   Assert.True(Ui.WaitFor(Function() Ui.Messages.Contains("Import complete!")))
+                   Settle()
+
+                   Dim log As DataTable = main.ItemMan.GetItemMan.Tables("tbl_ActivityLog_newseller")
+                   Assert.Equal({"Upload completed!", "Import complete!"}, log.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Action"))))
+                   Assert.Equal({"Upload completed!", "Import complete!"}, main.lvActLog.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+                   Assert.Equal(log.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ActID"))), main.lvActLog.Items.Cast(Of ListViewItem).Select(Function(i) CInt(i.Tag)))
+               End Sub)
+    End Sub
+
 #End Region
 
 #Region "Fees and schedule"
@@ -477,6 +508,27 @@ Public Class UploadTests
                    main.TurnOffAutoUpdateToolStripMenuItem.PerformClick()
                    Assert.Equal("Turn Off Auto Update", main.TurnOffAutoUpdateToolStripMenuItem.Text)
                    Assert.True(CBool(main.ItemMan.GetItemMan.Tables("AutoUpdate_demo").Rows(0)("IsAutoUpdate")))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ItemsFlaggedByTheCategoryUpdateAtLoginAreHighlightedInBlue()
+        App.Reset()
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "demo123")
+                   Add(main, NewItem(main, "Notebook in a retired category", "2010"), "tbl_OA")
+                   Add(main, NewItem(main, "Gaming laptop", "2001"), "tbl_OA")
+                   main.ItemMan.GetItemMan.Tables("CatVer_demo").Rows(0)("CatVer") = "68"
+                   main.SaveData()
+               End Sub)
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "demo123")
+                   Assert.True(Ui.WaitFor(Function() Ui.Messages.Contains("Update complete!")))
+                   Settle()
+
+                   Dim colour As Dictionary(Of String, Drawing.Color) = main.dgOverView.Rows.Cast(Of DataGridViewRow).ToDictionary(Function(r) CStr(r.Cells("Title").Value), Function(r) r.DefaultCellStyle.BackColor)
+                   Assert.Equal(Drawing.Color.LightBlue, colour("Notebook in a retired category"))
+                   Assert.NotEqual(Drawing.Color.LightBlue, colour("Gaming laptop"))
                End Sub)
     End Sub
 
