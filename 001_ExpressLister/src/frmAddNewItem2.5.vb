@@ -723,6 +723,7 @@ Partial Public Class frmAddNewItem2
             chkAuto1Min.Checked = False
 
             lblCatClassified.Visible = True
+            frmMainForm.SellFormat = "CA"
 
             ToolStripStatusLabel1.Text = "Classified category selected. Start Price, Bid Increment, and Duration are not required."
 
@@ -741,6 +742,7 @@ Partial Public Class frmAddNewItem2
             RestoreDataForAB()
 
             lblCatClassified.Visible = False
+            frmMainForm.SellFormat = "AB"
 
             ToolStripStatusLabel1.Text = "BuyNow category selected. Start Price and Bid Increment are not required."
 
@@ -759,6 +761,7 @@ Partial Public Class frmAddNewItem2
             RestoreDataForAB()
 
             lblCatClassified.Visible = False
+            frmMainForm.SellFormat = "AB"
 
             ToolStripStatusLabel1.Text = ""
         Catch ex As Exception

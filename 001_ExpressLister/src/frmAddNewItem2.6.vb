@@ -468,6 +468,26 @@ Partial Public Class frmAddNewItem2
 
     End Sub
 
+    ''' <summary>
+    ''' Saves the form as the template sName: the pictures are copied to UserDat\&lt;user&gt;\Templates
+    ''' under the name, then CreateTemplate writes the row.
+    ''' </summary>
+    Friend Sub SaveAsTemplate(ByVal sName As String)
+        ' The template name also names its picture files.
+        Dim sFileName As String = sName
+        For Each c As Char In Path.GetInvalidFileNameChars
+            sFileName = sFileName.Replace(c, "_"c)
+        Next
+
+        Dim sCatNum As String = ""
+        If cbxCat.SelectedIndex > -1 Then
+            sCatNum = GetCatNum(cbxCat.Text)
+        End If
+        Dim sPics() As String = SavePictureFiles(Application.StartupPath & "\UserDat\" & frmMainForm.Login.GetUserName & "\Templates", sFileName)
+        CreateTemplate(sName, GetPayMethodList(), CDec(GetPostageValue()), GetPostLocList(), _
+                       GetDurationDays(), sCatNum, sPics(0), sPics(1), sPics(2), sPics(3), sPics(4), sPics(5))
+    End Sub
+
     Function GetTemplateName() As String
         Dim st As String = InputBox("Enter a template name:", "Create Template", "New Template")
         Return st

@@ -241,7 +241,8 @@ Partial Class frmAddNewItem2
     ''' location, -2 by weight, 0, -4 no postage), line breaks in the description and the
     ''' instructions become &lt;br&gt;. A new item takes the main form's next ItemID, an edited one
     ''' keeps its own; its pictures are written to UserDat\&lt;user&gt;\Pics\&lt;ItemID&gt;\ and
-    ''' the item is checked with ItemManager.CheckItemValid.
+    ''' the item is checked with ItemManager.CheckItemValid. With Save as Template ticked, the form
+    ''' is also saved as the template TplName.
     ''' </summary>
     Public Function CreateItem() As Item
         Dim itm As New Item
@@ -324,6 +325,7 @@ Partial Class frmAddNewItem2
 
         ' Sets IsValid and IsCategorised when the item passes.
         frmMainForm.ItemMan.CheckItemValid(itm)
+        If chkSaveTemplate.Checked Then SaveAsTemplate(TplName)
 
         Return itm
     End Function

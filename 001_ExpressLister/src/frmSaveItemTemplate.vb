@@ -2,7 +2,7 @@ Imports System.IO
 
 ''' <summary>
 ''' Asks for a template name and saves the item wizard's current entries under it through
-''' frmAddNewItem2.CreateTemplate. The pictures are copied to UserDat\&lt;user&gt;\Templates.
+''' frmAddNewItem2.SaveAsTemplate. The pictures are copied to UserDat\&lt;user&gt;\Templates.
 ''' </summary>
 Public Class frmSaveItemTemplate
 
@@ -35,21 +35,7 @@ Public Class frmSaveItemTemplate
                 Next
             End If
 
-            ' The template name also names its picture files.
-            Dim sFileName As String = sName
-            For Each c As Char In Path.GetInvalidFileNameChars
-                sFileName = sFileName.Replace(c, "_"c)
-            Next
-
-            With frmAddNewItem2
-                Dim sCatNum As String = ""
-                If .cbxCat.SelectedIndex > -1 Then
-                    sCatNum = .GetCatNum(.cbxCat.Text)
-                End If
-                Dim sPics() As String = .SavePictureFiles(Application.StartupPath & "\UserDat\" & sUser & "\Templates", sFileName)
-                .CreateTemplate(sName, .GetPayMethodList(), CDec(.GetPostageValue()), .GetPostLocList(), _
-                                .GetDurationDays(), sCatNum, sPics(0), sPics(1), sPics(2), sPics(3), sPics(4), sPics(5))
-            End With
+            frmAddNewItem2.SaveAsTemplate(sName)
 
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()

@@ -186,6 +186,9 @@ Public Class frmVShopManager
             If oEL2.ChangeCustomCategoryName(UserName, CInt(node.Tag), sName) Then
                 node.Text = sName
                 FillMoveList()
+                ' The items of the category and of those under it take the new path.
+                oVShop.UpdateCustomCatTree()
+                ShowItems()
             Else
                 MsgBox("The category could not be renamed.", MsgBoxStyle.Information, "vShop Manager")
             End If

@@ -436,6 +436,29 @@ SaveFiles:
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Gives every item in vShop.xml the path its category has in the tree now, as after a rename
+    ''' of the category or of one above it. Items of categories not in the tree keep theirs.
+    ''' </summary>
+    Public Sub UpdateCustomCatTree()
+        Try
+            Dim XmlDataSet As New DataSet
+            Dim sXMLFileName As String = Application.StartupPath & "\UserDat\" & cUserName & "\vshop\vShop.xml"
+            XmlDataSet.ReadXml(sXMLFileName, XmlReadMode.ReadSchema)
+
+            Dim DataTable As DataTable, DataRow As DataRow, itemNode As TreeNode
+            For Each DataTable In XmlDataSet.Tables
+                For Each DataRow In DataTable.Rows
+                    itemNode = GetNodeByTag(cTVCustomCat.Nodes, CType(DataRow("vShopCatNum"), String))
+                    If Not itemNode Is Nothing Then DataRow("vShopCatTree") = itemNode.FullPath
+                Next
+            Next
+            XmlDataSet.WriteXml(sXMLFileName, XmlWriteMode.WriteSchema)
+        Catch ex As Exception
+            MsgBox(ex.Message, 64, "vShop Manager")
+        End Try
+    End Sub
+
     'Get Items for each custom category from Xml
     Public Function GetItemsForCustomCat(ByVal sTableName As String) As DataTable
         Try

@@ -315,6 +315,42 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub VShopRenameGivesTheItemsOfTheCategoryAndTheOnesUnderItTheNewPath()
+        App.Reset()
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "demo123")
+                   AddItem(main, "tbl_OA_demo", "Red shoes")
+                   AddItem(main, "tbl_OA_demo", "Blue boots")
+                   Ui.WhenShown(Of frmVShopManager)(ItemSteps.Guarded(Of frmVShopManager)(Sub(f)
+                                                        AnswerInputBox("New Category", "Footwear")
+                                                        f.btnNewCat.PerformClick()
+                                                        f.tvCustomCat.SelectedNode = f.tvCustomCat.Nodes(0).Nodes(0)
+                                                        AnswerInputBox("New Category", "Boots")
+                                                        f.btnNewCat.PerformClick()
+                                                        ' Red shoes to Footwear, Blue boots to Footwear\Boots.
+                                                        For Each target As TreeNode In {f.tvCustomCat.Nodes(0).Nodes(0), f.tvCustomCat.Nodes(0).Nodes(0).Nodes(0)}
+                                                            f.tvCustomCat.SelectedNode = f.tvCustomCat.Nodes(0)
+                                                            f.dgvItems.Rows(0).Selected = True
+                                                            f.cboMoveTo.SelectedItem = target
+                                                            f.btnMove.PerformClick()
+                                                        Next
+                                                        f.tvCustomCat.SelectedNode = f.tvCustomCat.Nodes(0).Nodes(0)
+                                                        AnswerInputBox("Rename Category", "Shoes")
+                                                        f.btnRenameCat.PerformClick()
+                                                        Assert.Equal("All\Shoes", Titles(f.dgvItems, "vShopCatTree"))
+                                                        f.btnClose.PerformClick()
+                                                    End Sub))
+                   main.VShopManagerToolStripMenuItem.PerformClick()
+                   ItemSteps.Check()
+                   Assert.Equal({"Update complete!"}, Ui.Messages)
+               End Sub)
+        Dim ds As New DataSet
+        ds.ReadXml(Path.Combine(App.Folder, "UserDat", "demo", "vshop", "vShop.xml"), XmlReadMode.ReadSchema)
+        Dim rows = ds.Tables.Cast(Of DataTable).SelectMany(Function(t) t.Select()).OrderBy(Function(r) CInt(r("ItemID")))
+        Assert.Equal({"All\Shoes", "All\Shoes\Boots"}, rows.Select(Function(r) CStr(r("vShopCatTree"))))
+    End Sub
+
+    <Fact>
     Public Sub AboutBoxAndHelpLinksOpen()
         App.Reset()
         Dim pages() As String = {"http://www.auctions.example/secure/OA/itemactions/oa_edit.aspx?itemid=7001",

@@ -237,4 +237,29 @@ Public Class ItemRuleTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub AClassifiedAdIsStoredAsOneAndEditedInTheClassifiedViewWithItsDuration()
+        App.Reset()
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "demo123")
+                   Dim car As Integer = ItemSteps.MakeItem(main, "Sedan", 2)
+                   Assert.Equal("CA", ItemSteps.Row(main, car)("SellingFormat"))
+                   ItemSteps.SelectRows(main, car)
+                   Ui.WhenShown(Of frmAddNewItem2)(ItemSteps.Guarded(Of frmAddNewItem2)(
+                       Sub(w)
+                           Ui.WaitFor(Function() w.txtTitle.Text <> "")
+                           Assert.True(w.lblCatClassified.Visible)
+                           Assert.Equal("45 Days (Classified Only)", w.cbxDuration.Text)
+                           w.txtTitle.Text = "Sedan, one owner"
+                           w.btnQuickFinish.PerformClick()
+                       End Sub))
+                   main.btnEditItem.PerformClick()
+                   ItemSteps.Check()
+               End Sub)
+        Dim row As DataRow = ItemSteps.SavedRow("tbl_OA_demo", 1)
+        Assert.Equal("Sedan, one owner", row("Title"))
+        Assert.Equal(45, CInt(row("Duration")))
+        Assert.Equal("CA", row("SellingFormat"))
+    End Sub
+
 End Class

@@ -273,6 +273,45 @@ Public Class ItemTests
     End Sub
 
     <Fact>
+    Public Sub AnItemSavedWithSaveAsTemplateTickedIsOfferedAsThatTemplate()
+        App.Reset()
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "demo123")
+                   main.GetLastCat.Add("1002-->Antiques & Art\Furniture\Chairs")
+                   Ui.WhenShown(Of frmAddNewItem2)(ItemSteps.Guarded(Of frmAddNewItem2)(
+                       Sub(w)
+                           ItemSteps.Ready(w)
+                           ItemSteps.FillRequired(w, "Oak chair", 0)
+                           w.btnNext.PerformClick()
+                           w.txtDesc.Text = "Template text"
+                           AnswerInputBox("Create Template", "Chairs")
+                           ItemSteps.Click(w.chkSaveTemplate)
+                           w.btnFinish.PerformClick()
+                       End Sub))
+                   main.NewToolStripButton.PerformClick()
+                   ItemSteps.Check()
+                   ItemSteps.Settle(Of frmAddNewItem2)()
+
+                   Ui.WhenShown(Of frmAddNewItem2)(ItemSteps.Guarded(Of frmAddNewItem2)(
+                       Sub(w)
+                           ItemSteps.Ready(w)
+                           Ui.WhenShown(Of frmTemplates)(ItemSteps.Guarded(Of frmTemplates)(
+                               Sub(t)
+                                   Assert.Equal({"Chairs"}, t.lstTemplates.Items.Cast(Of String))
+                                   t.btnOK.PerformClick()
+                               End Sub))
+                           w.btnLoadTemplate.PerformClick()
+                           Assert.Equal("Oak chair", w.txtTitle.Text)
+                           Assert.Equal("Template text", w.txtDesc.Text)
+                           w.btnCancel.PerformClick()
+                       End Sub))
+                   main.NewToolStripButton.PerformClick()
+                   ItemSteps.Check()
+                   Assert.Equal(1, main.dgOverView.Rows.Count)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub APreviewIsWrittenAndOpenedWithTheChosenBrowser()
         App.Reset()
         Dim sRecord As String = Path.Combine(Path.GetTempPath(), "items2_browser_" & Guid.NewGuid.ToString("N") & ".txt")
