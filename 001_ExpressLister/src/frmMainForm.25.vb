@@ -81,6 +81,9 @@ Partial Public Class frmMainForm
     Private Sub ReportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ReportToolStripMenuItem.Click
         Try
             My.Forms.frmReportOptions.ShowDialog(Me)
+            ' frmReportOptions hides itself to show the report; Mono then leaves its owner
+            ' disabled, where Windows enables it again when the modal loop ends.
+            Me.Enabled = True
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
         End Try

@@ -1712,10 +1712,8 @@ Partial Public Class frmMainForm
             cItemDetails = Nothing
 
             ' Category matching is offered only after the import, the grid update and the mapping
-            ' have finished.
-            If MsgBox("Please match eBay categories to TorviVio categories.", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Match Categories") = MsgBoxResult.Yes Then
-                MapeBayCat(MyLogin, im)
-            End If
+            ' have finished. It runs on the UI thread, whose default forms are the main window's.
+            Me.Invoke(New MethodInvoker(AddressOf AskMapeBayCat))
 
         Catch ex As Threading.ThreadAbortException
             ' The runtime rethrows ThreadAbortException after this block, and Finally still runs.
@@ -1745,6 +1743,12 @@ Partial Public Class frmMainForm
             dsItemDetails.Dispose()
         End Try
 
+    End Sub
+
+    Private Sub AskMapeBayCat()
+        If MsgBox("Please match eBay categories to TorviVio categories.", MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Match Categories") = MsgBoxResult.Yes Then
+            MapeBayCat(MyLogin, im)
+        End If
     End Sub
 
 #End Region

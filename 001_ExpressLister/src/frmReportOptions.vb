@@ -14,6 +14,7 @@ Public Class frmReportOptions
             ' report viewer opened below.
             Me.Visible = False
             My.Forms.frmMainForm.Select()
+            My.Forms.frmReport.SelectedReport = fieldsListBox.CheckedIndices(0)
             My.Forms.frmReport.ShowDialog(Me)
         End If
     End Sub

@@ -235,6 +235,37 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub ASecondReportShowsTheLayoutTickedWithTheKeysAndTheMainWindowStaysUsable()
+        App.Reset()
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "demo123")
+                   AddItem(main, "tbl_OA_demo", "Red shoes")
+                   Dim columns As String = ""
+                   Ui.WhenShown(Of frmReport)(Sub(f) f.Close())
+                   Ui.WhenShown(Of frmReportOptions)(Sub(f)
+                                                         ClickEntry(f.fieldsListBox, 1)
+                                                         f.btnOK.PerformClick()
+                                                     End Sub)
+                   main.ReportToolStripMenuItem.PerformClick()
+                   Assert.True(main.Enabled)
+                   ' The second time the layout is ticked with the arrow and space keys: no click.
+                   Ui.WhenShown(Of frmReport)(Sub(f)
+                                                  columns = String.Join("|", f.ReportViewer1.Controls.OfType(Of DataGridView).First().Columns.Cast(Of DataGridViewColumn).Select(Function(c) c.Name))
+                                                  f.Close()
+                                              End Sub)
+                   Ui.WhenShown(Of frmReportOptions)(Sub(f)
+                                                         f.fieldsListBox.SetItemChecked(f.fieldsListBox.CheckedIndices(0), False)
+                                                         f.fieldsListBox.SelectedIndex = 3
+                                                         f.fieldsListBox.SetItemChecked(3, True)
+                                                         f.btnOK.PerformClick()
+                                                     End Sub)
+                   main.ReportToolStripMenuItem.PerformClick()
+                   Assert.Equal("Title|BuyNow|StartTime|Duration|Quantity", columns)
+                   Assert.True(main.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub BackupHoldsTheUsersItemTablesWithDescriptionsButNotTheBin()
         App.Reset()
         Dim target As String = TempFile("backup.xml")

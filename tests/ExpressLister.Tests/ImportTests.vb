@@ -376,6 +376,29 @@ Public Class ImportTests
         Assert.Equal(1004, CInt(ws.ProcessEbayCats(1, {99999}).Tables("UserCat").Rows(0)("TorvivioCatID")))
     End Sub
 
+    <Fact>
+    Public Sub YesAfterACsvImportMatchesInTheMainWindowsOwnMatchWindow()
+        App.Reset()
+        For Each f As String In {"EbayMapItems.xml", "catMap.xml", "UserCat.xml"}
+            File.Delete(Path.Combine(App.Folder, f))
+        Next
+        Dim csv As String = Path.Combine(NewFolder(), "items.csv")
+        File.WriteAllText(csv, "Title,Category 1,Format,Quantity,Starting Price,Duration" & vbCrLf & "Wooden chair,11700,Auction,1,1.00,3" & vbCrLf)
+        Ui.Run(Sub()
+                   Dim main As frmMainForm = App.Start("demo", "demo123")
+                   Dim mainsOwn As Boolean
+                   Ui.WhenShown(Of frmShowMeHowToImport)(Sub(f) f.btnOK.PerformClick())
+                   AnswerFileDialog(csv)
+                   ' Looked at from the main window's thread: the match window is its default one.
+                   WhenVisible(Function(f) TypeOf f Is frmEbayList, Sub(f) mainsOwn = f Is ExpressLister.My.MyProject.Forms.frmEbayList)
+                   Ui.WhenShown(Of frmEbayList)(Sub(f) f.btnMap.PerformClick())
+                   main.FromEBayToolStripMenuItem.PerformClick()
+                   Assert.True(Ui.WaitFor(Function() Ui.Messages.Any(Function(m) m.StartsWith("Match Complete."))))
+                   Assert.True(mainsOwn)
+                   Assert.Equal("1002", CStr(FolderTable(main, "Imported Items (").Rows(0)("CatID")))
+               End Sub)
+    End Sub
+
 #End Region
 
 End Class
