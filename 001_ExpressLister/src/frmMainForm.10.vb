@@ -345,6 +345,14 @@ Partial Public Class frmMainForm
         Me.lvActLog.Items.Add(lvItem)
     End Sub
 
+    ''' <summary>The activity log's list entry for a row of tbl_ActivityLog_: its date, action and ActID (tag).</summary>
+    Function ActivityItem(ByVal dr As DataRow) As ListViewItem
+        Dim lvItem As New ListViewItem(CStr(dr("OnDate")))
+        lvItem.SubItems.Add(CStr(dr("Action")))
+        lvItem.Tag = dr("ActID")
+        Return lvItem
+    End Function
+
     ''' <summary>
     ''' Records an activity: a row in the user's log table and its entry in the list, added
     ''' through UpdateActivity when a worker thread calls.
@@ -352,9 +360,7 @@ Partial Public Class frmMainForm
     Sub RecordActivity(ByVal sAction As String)
         MaxActID = MaxActID + 1
         Dim dr As DataRow = im.GetItemMan.Tables("tbl_ActivityLog_" & MyLogin.GetUserName).Rows.Add(MaxActID, Now, sAction)
-        Dim lvItem As New ListViewItem(CStr(dr("OnDate")))
-        lvItem.SubItems.Add(sAction)
-        lvItem.Tag = dr("ActID")
+        Dim lvItem As ListViewItem = ActivityItem(dr)
         If Me.lvActLog.InvokeRequired Then
             Me.Invoke(New UpdateActivity(AddressOf AddActivity), lvItem)
         Else

@@ -77,10 +77,7 @@ Partial Public Class frmMainForm
 
         lvActLog.Items.Clear()
         For Each dr As DataRow In im.GetItemMan.Tables("tbl_ActivityLog_" & sUser).Rows
-            Dim lvItem As New ListViewItem(CStr(dr("OnDate")))
-            lvItem.SubItems.Add(CStr(dr("Action")))
-            lvItem.Tag = dr("ActID")
-            AddActivity(lvItem)
+            AddActivity(ActivityItem(dr))
             If CInt(dr("ActID")) > MaxActID Then MaxActID = CInt(dr("ActID"))
         Next
 

@@ -41,6 +41,13 @@ Public Class ImportTests
     End Function
 
     ''' <summary>A new folder for the files a test makes.</summary>
+    ''' <summary>Removes the category matches an earlier import left beside the program.</summary>
+    Private Shared Sub ClearCategoryMatches()
+        For Each f As String In {"EbayMapItems.xml", "catMap.xml", "UserCat.xml"}
+            File.Delete(Path.Combine(App.Folder, f))
+        Next
+    End Sub
+
     Private Shared Function NewFolder() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "ImportTests_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
@@ -308,9 +315,7 @@ Public Class ImportTests
     <Fact>
     Public Sub ImportCsvAndMatchItsCategories()
         App.Reset()
-        For Each f As String In {"EbayMapItems.xml", "catMap.xml", "UserCat.xml"}
-            File.Delete(Path.Combine(App.Folder, f))
-        Next
+        ClearCategoryMatches()
         Directory.CreateDirectory(Path.Combine(fx.DataFolder, "pic", "csv"))
         File.WriteAllBytes(Path.Combine(fx.DataFolder, "pic", "csv", "chair.jpg"), Jpeg(640, 480))
         Dim pics As String = fx.Url.Replace("EL2.asmx", "pic/csv/")
@@ -379,9 +384,7 @@ Public Class ImportTests
     <Fact>
     Public Sub YesAfterACsvImportMatchesInTheMainWindowsOwnMatchWindow()
         App.Reset()
-        For Each f As String In {"EbayMapItems.xml", "catMap.xml", "UserCat.xml"}
-            File.Delete(Path.Combine(App.Folder, f))
-        Next
+        ClearCategoryMatches()
         Dim csv As String = Path.Combine(NewFolder(), "items.csv")
         File.WriteAllText(csv, "Title,Category 1,Format,Quantity,Starting Price,Duration" & vbCrLf & "Wooden chair,11700,Auction,1,1.00,3" & vbCrLf)
         Ui.Run(Sub()

@@ -58,6 +58,19 @@ Public Class UploadTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' Adds a new item to the upload list and uploads it alone with Upload > Selected Items, the fees
+    ''' not shown and the listing policy accepted.
+    ''' </summary>
+    Private Shared Sub UploadNewItem(ByVal main As frmMainForm, ByVal title As String, ByVal catID As String)
+        main.ShowFee = False
+        Add(main, NewItem(main, title, catID))
+        ShowList(main, 0)
+        SelectRows(main, title)
+        Ui.WhenShown(Of frmListingPolicy)(Sub(f) f.btnAccept.PerformClick())
+        main.SelectedItemsToolStripMenuItem3.PerformClick()
+    End Sub
+
     Private Shared Function Row(ByVal main As frmMainForm, ByVal table As String, ByVal title As String) As DataRow
         Return main.ItemMan.GetItemMan.Tables(table & "_" & main.Login.GetUserName).Rows.Cast(Of DataRow)().SingleOrDefault(Function(r) CStr(r("Title")) = title)
     End Function
@@ -230,17 +243,12 @@ Public Class UploadTests
                    Dim seed As String = File.ReadAllText(versions)
                    File.AppendAllText(versions, "L" & vbTab & "3" & vbTab & "3" & vbTab & "Y" & vbTab & "2009-01-01T00:00:00" & vbLf)
                    Try
-                       main.ShowFee = False
-                       Add(main, NewItem(main, "Pine bookcase", "1003"))
-                       ShowList(main, 0)
-                       SelectRows(main, "Pine bookcase")
                        Dim shown As Boolean = False
-                       Ui.WhenShown(Of frmListingPolicy)(Sub(f) f.btnAccept.PerformClick())
                        Ui.WhenShown(Of frmListerDownloadInstructions)(Sub(f)
                                                                           shown = True
                                                                           f.btnOK.PerformClick()
                                                                       End Sub)
-                       main.SelectedItemsToolStripMenuItem3.PerformClick()
+                       UploadNewItem(main, "Pine bookcase", "1003")
 
                        Assert.True(shown)
                        Assert.False(main.ToolStrip2.Enabled)
@@ -287,12 +295,7 @@ Public Class UploadTests
         App.Reset()
         Ui.Run(Sub()
                    Dim main As frmMainForm = App.Start("buyer", "buy123")
-                   main.ShowFee = False
-                   Add(main, NewItem(main, "Concert ticket pair", "5002"))
-                   ShowList(main, 0)
-                   SelectRows(main, "Concert ticket pair")
-                   Ui.WhenShown(Of frmListingPolicy)(Sub(f) f.btnAccept.PerformClick())
-                   main.SelectedItemsToolStripMenuItem3.PerformClick()
+                   UploadNewItem(main, "Concert ticket pair", "5002")
                    Assert.Equal("Service not available at the moment! Please try again later", Ui.Messages.Last())
 
                    Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = ServiceFixture.UnreachableUrl()
@@ -321,12 +324,7 @@ Public Class UploadTests
         ds.WriteXml(items, XmlWriteMode.WriteSchema)
         Ui.Run(Sub()
                    Dim main As frmMainForm = App.Start("newseller", "new123")
-                   main.ShowFee = False
-                   Add(main, NewItem(main, "Oak stool", "1002"))
-                   ShowList(main, 0)
-                   SelectRows(main, "Oak stool")
-                   Ui.WhenShown(Of frmListingPolicy)(Sub(f) f.btnAccept.PerformClick())
-                   main.SelectedItemsToolStripMenuItem3.PerformClick()
+                   UploadNewItem(main, "Oak stool", "1002")
                    Assert.True(Ui.WaitFor(Function() Ui.Messages.Contains("Upload completed!")))
                    Settle()
                    AnswerFileDialog(items)
