@@ -159,7 +159,7 @@ Public Class EbayCatProcessor
             Dim dsSave As New DataSet
             If dsSave Is Nothing = False Then
                 Dim sPath As String = Application.StartupPath & "\catMap.xml"
-                dsSave.Tables.Add(dtMap)
+                dsSave.Tables.Add(dtMap.Copy())
                 ' WriteSchema stores the column types with the data, so the integer ID columns
                 ' read back as integers.
                 dsSave.WriteXml(sPath, XmlWriteMode.WriteSchema)
