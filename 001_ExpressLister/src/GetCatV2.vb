@@ -69,11 +69,13 @@ Public Class GetCatV2
                             ' Option Strict Off allows the integer to be passed where a string is
                             ' expected. It is compared as text against node Names.
                             ftn = GetNodeByText(tvCatV2.Nodes, iParentNode)
-                            tn = New TreeNode(sCatName)
-                            tn.Name = iCatNum
-                            tn.Tag = CStr(iCatNum)
-                            ftn.Nodes.Add(tn)
-                            Exit For
+                            If ftn Is Nothing = False Then
+                                tn = New TreeNode(sCatName)
+                                tn.Name = iCatNum
+                                tn.Tag = CStr(iCatNum)
+                                ftn.Nodes.Add(tn)
+                                Exit For
+                            End If
                         End If
                     Next
                 End If
