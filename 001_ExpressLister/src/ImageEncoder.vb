@@ -35,19 +35,18 @@ Public Class ImageEncoder
     Public Function EncodeURL(ByVal inputFileName As String) As String
         Dim ret As String
         Dim binaryData() As Byte
-        Dim inFile As FileStream
         Dim webClient As WebClient = New WebClient()
         Try
-            ' The stream returned by WebClient is cast to FileStream, and any exception here
+            ' The downloaded bytes get one extra zero byte, as in Encode, and any exception here
             ' returns Nothing after a message box.
-            inFile = CType(webClient.OpenRead(inputFileName), FileStream)
-            ReDim binaryData(CInt(inFile.Length))
-            Dim bytesRead As Long = inFile.Read(binaryData, 0, CInt(inFile.Length))
-            inFile.Close()
+            binaryData = webClient.DownloadData(inputFileName)
+            ReDim Preserve binaryData(binaryData.Length)
 
         Catch ex As Exception
             MsgBox(ex.Message)
             Return Nothing
+        Finally
+            webClient.Dispose()
         End Try
         ret = ""
         Try
@@ -113,7 +112,7 @@ Public Class ImageEncoder
             ' both versions of this code agree, though, or you will be very
             ' unhappy with the results. 
 
-            Dim inFile As New StreamReader(inputFileName, _
+            Using inFile As New StreamReader(inputFileName, _
                 Encoding.ASCII)
 
             ' The array has one more slot than the file has characters. The string below leaves
@@ -123,6 +122,7 @@ Public Class ImageEncoder
             ' With ASCII, one file byte is one character, so BaseStream.Length equals the
             ' character count.
             inStr = New String(chars, 0, chars.Length - 1)
+            End Using
 
         Catch ex As Exception
             Console.WriteLine("{0}", ex.Message)
