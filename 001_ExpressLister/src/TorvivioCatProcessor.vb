@@ -93,9 +93,9 @@ Public Class TorvivioCatProcessor
     Public Function SaveUserCat(ByVal iEbayId As Integer, ByVal iTorvivioID As Integer, ByVal sEbayTree As String, ByVal sTorvivioTree As String) As Boolean
 
         If IO.File.Exists(Application.StartupPath & "\UserCat.xml") Then
-            InsertUserCatData(iEbayId, iTorvivioID, sEbayTree, sTorvivioTree)
+            Return InsertUserCatData(iEbayId, iTorvivioID, sEbayTree, sTorvivioTree)
         Else
-            CreateCustermizedCat(iEbayId, iTorvivioID, sEbayTree, sTorvivioTree)
+            Return CreateCustermizedCat(iEbayId, iTorvivioID, sEbayTree, sTorvivioTree)
         End If
     End Function
     Private Function InsertUserCatData(ByVal iEbayId As Integer, ByVal iTorvivioID As Integer, ByVal sEbayTree As String, ByVal sTorvivioTree As String) As Boolean
