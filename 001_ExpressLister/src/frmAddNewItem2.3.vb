@@ -606,6 +606,7 @@ Partial Public Class frmAddNewItem2
 
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
+            AddNewItemToDB = 1 'error
         End Try
 
     End Function
@@ -790,6 +791,7 @@ Partial Public Class frmAddNewItem2
             Return 0
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
+            Return -1
         End Try
     End Function
 
@@ -873,6 +875,7 @@ Partial Public Class frmAddNewItem2
             Return 0
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
+            Return -1
         End Try
     End Function
 

@@ -89,6 +89,10 @@ Public Class ItemRuleTests
                      Assert.Equal(410, w.CheckRequirements())
                      w.cbxDuration.SelectedIndex = 6
                      Assert.Equal(0, w.CheckRequirements())
+                     ' A price that is no number is refused, not passed.
+                     Valid(w)
+                     w.txtStartPrice.Text = "ten"
+                     Assert.Equal(-1, w.CheckRequirements())
                  End Sub)
     End Sub
 
