@@ -34,7 +34,7 @@ Partial Public Class frmAddNewItem2
             Case "1"
                 If BitmapViewer1.Bitmap.IsEmpty = False Then
                     BitmapViewer1.Bitmap.Save(TempMem, New JpegEncoderOptions(CompLevel, False))
-                    imByte = TempMem.GetBuffer
+                    imByte = TempMem.ToArray
                     PicData = (Convert.ToBase64String(imByte))
                     imByte = Nothing
                 Else
@@ -44,7 +44,7 @@ Partial Public Class frmAddNewItem2
             Case "2"
                 If BitmapViewer2.Bitmap.IsEmpty = False Then
                     BitmapViewer2.Bitmap.Save(TempMem, New JpegEncoderOptions(CompLevel, False))
-                    imByte = TempMem.GetBuffer
+                    imByte = TempMem.ToArray
                     PicData = (Convert.ToBase64String(imByte))
                     imByte = Nothing
                 Else
@@ -53,7 +53,7 @@ Partial Public Class frmAddNewItem2
             Case "3"
                 If BitmapViewer3.Bitmap.IsEmpty = False Then
                     BitmapViewer3.Bitmap.Save(TempMem, New JpegEncoderOptions(CompLevel, False))
-                    imByte = TempMem.GetBuffer
+                    imByte = TempMem.ToArray
                     PicData = (Convert.ToBase64String(imByte))
                     imByte = Nothing
                 Else
@@ -62,7 +62,7 @@ Partial Public Class frmAddNewItem2
             Case "1b"
                 If BitmapViewer1b.Bitmap.IsEmpty = False Then
                     BitmapViewer1b.Bitmap.Save(TempMem, New JpegEncoderOptions(CompLevel, False))
-                    imByte = TempMem.GetBuffer
+                    imByte = TempMem.ToArray
                     PicData = (Convert.ToBase64String(imByte))
                     imByte = Nothing
                 Else
@@ -72,7 +72,7 @@ Partial Public Class frmAddNewItem2
             Case "2b"
                 If BitmapViewer2b.Bitmap.IsEmpty = False Then
                     BitmapViewer2b.Bitmap.Save(TempMem, New JpegEncoderOptions(CompLevel, False))
-                    imByte = TempMem.GetBuffer
+                    imByte = TempMem.ToArray
                     PicData = (Convert.ToBase64String(imByte))
                     imByte = Nothing
                 Else
@@ -81,7 +81,7 @@ Partial Public Class frmAddNewItem2
             Case "3b"
                 If BitmapViewer3b.Bitmap.IsEmpty = False Then
                     BitmapViewer3b.Bitmap.Save(TempMem, New JpegEncoderOptions(CompLevel, False))
-                    imByte = TempMem.GetBuffer
+                    imByte = TempMem.ToArray
                     PicData = (Convert.ToBase64String(imByte))
                     imByte = Nothing
                 Else
@@ -213,7 +213,7 @@ Partial Public Class frmAddNewItem2
                 downloadedByteSize += ByteSize
                 ' The percentage is a Double rounded on assignment, so 512 of 2048 bytes gives 25
                 ' and the last chunk gives 100.
-                readByteSize = (downloadedByteSize / TotalDataSize) * 100
+                If TotalDataSize > 0 Then readByteSize = (downloadedByteSize / TotalDataSize) * 100
 
                 RaiseEvent DownloadURLImage(readByteSize)
             End While
@@ -236,6 +236,8 @@ Partial Public Class frmAddNewItem2
             pbDownloadImg.Visible = False
 
         Catch ex As Exception
+            If fstream IsNot Nothing Then fstream.Close()
+            If rStream IsNot Nothing Then rStream.Close()
             pbDownloadImg.Visible = False
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -292,7 +294,7 @@ Partial Public Class frmAddNewItem2
                 fstream.Write(buffer, 0, ByteSize)
                 downloadedByteSize += ByteSize
                 ' Same progress rule as slot 1: downloaded bytes over ContentLength, times 100.
-                readByteSize = (downloadedByteSize / TotalDataSize) * 100
+                If TotalDataSize > 0 Then readByteSize = (downloadedByteSize / TotalDataSize) * 100
 
                 RaiseEvent DownloadURLImage(readByteSize)
             End While
@@ -311,6 +313,8 @@ Partial Public Class frmAddNewItem2
             pbDownloadImg.Visible = False
 
         Catch ex As Exception
+            If fstream IsNot Nothing Then fstream.Close()
+            If rStream IsNot Nothing Then rStream.Close()
             pbDownloadImg.Visible = False
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -368,7 +372,7 @@ Partial Public Class frmAddNewItem2
                 fstream.Write(buffer, 0, ByteSize)
                 downloadedByteSize += ByteSize
                 ' Same progress rule as slot 1: downloaded bytes over ContentLength, times 100.
-                readByteSize = (downloadedByteSize / TotalDataSize) * 100
+                If TotalDataSize > 0 Then readByteSize = (downloadedByteSize / TotalDataSize) * 100
 
                 RaiseEvent DownloadURLImage(readByteSize)
             End While
@@ -387,6 +391,8 @@ Partial Public Class frmAddNewItem2
 
             pbDownloadImg.Visible = False
         Catch ex As Exception
+            If fstream IsNot Nothing Then fstream.Close()
+            If rStream IsNot Nothing Then rStream.Close()
             pbDownloadImg.Visible = False
             MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -473,6 +479,7 @@ Partial Public Class frmAddNewItem2
                 m = Decimal.Round(m, 2)
                 txtStartPrice.Text = m
             End If
+            ErrorProvider1.SetError(txtStartPrice, "")
         Catch ex As Exception
             ' The error is only flagged on the field; the text is left as typed.
             ErrorProvider1.SetError(txtStartPrice, _
@@ -512,6 +519,7 @@ Partial Public Class frmAddNewItem2
                 m = Decimal.Round(m, 2)
                 txtBuyNow.Text = m
             End If
+            ErrorProvider1.SetError(txtBuyNow, "")
         Catch ex As Exception
             ErrorProvider1.SetError(txtBuyNow, _
                                             "BuyNow is not valid. Please enter an amount ($0.05 - $9999999.00)!")
@@ -553,6 +561,7 @@ Partial Public Class frmAddNewItem2
                 m = Decimal.Round(m, 2)
                 txtBidIncre.Text = m
             End If
+            ErrorProvider1.SetError(txtBidIncre, "")
         Catch ex As Exception
             ErrorProvider1.SetError(txtBidIncre, _
                                             "BidIncre is not valid. Please enter an amount ($0.05 - $9999999.00)!")
@@ -615,6 +624,7 @@ Partial Public Class frmAddNewItem2
                 ' Entering a postage amount unticks free postage.
                 chkFreePostage.Checked = False
             End If
+            ErrorProvider1.SetError(txtPostage, "")
         Catch ex As Exception
             ErrorProvider1.SetError(txtPostage, _
                                             "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
@@ -656,6 +666,7 @@ Partial Public Class frmAddNewItem2
                 m = Decimal.Round(m, 2)
                 txtQty.Text = m
             End If
+            ErrorProvider1.SetError(txtQty, "")
         Catch ex As Exception
             ErrorProvider1.SetError(txtQty, _
                                             "Quantity is not valid. Please enter an amount (1 - 999)!")
