@@ -363,6 +363,7 @@ Partial Public Class frmAddNewItem2
                     ' catID reaches the CatID column because DataTable column lookup by name
                     ' ignores case when there is no exact match.
                     dr("catID") = Cat
+                    dr("CatTree") = cbxCat.SelectedItem.ToString
                     dr("Detail") = txtDesc.Text
                     dr("Reference") = txtReference.Text
                     dr("PicData1") = pic1
