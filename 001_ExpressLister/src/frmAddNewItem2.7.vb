@@ -204,11 +204,11 @@ Partial Public Class frmAddNewItem2
             If PreviousValues.Contains("chkLocal") And chkLocal.Enabled Then
                 chkLocal.Checked = Convert.ToBoolean(PreviousValues.Item("chkLocal"))
             End If
-            ' The bid options are restored whether or not their boxes are enabled.
-            If PreviousValues.Contains("chkBidNow") Then
+            ' The bid options are only restored while their boxes are enabled.
+            If PreviousValues.Contains("chkBidNow") And chkBidNow.Enabled Then
                 chkBidNow.Checked = Convert.ToBoolean(PreviousValues.Item("chkBidNow"))
             End If
-            If PreviousValues.Contains("chkAuto1Min") Then
+            If PreviousValues.Contains("chkAuto1Min") And chkAuto1Min.Enabled Then
                 chkAuto1Min.Checked = Convert.ToBoolean(PreviousValues.Item("chkAuto1Min"))
             End If
 
@@ -427,6 +427,7 @@ Partial Public Class frmAddNewItem2
         Try
             SaveWorks()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
         End Try
     End Sub
 
