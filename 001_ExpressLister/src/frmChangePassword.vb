@@ -21,7 +21,7 @@ Public Class frmChangePassword
         End If
 
 
-        If txtNewPWD.Text.Length <= 0 Then
+        If txtNewPWD.Text.Trim.Length <= 0 Then
             MsgBox("Please enter new password!", MsgBoxStyle.Information, "Password")
             Exit Sub
         End If
