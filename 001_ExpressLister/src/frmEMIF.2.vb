@@ -79,8 +79,8 @@ Partial Public Class frmEMIF
                 End If
             End If
 
-            ' The wait form is shown before the edit and the save, and hidden only after both
-            ' finish.
+            ' The wait form is shown before the edit and the save, and hidden after both finish
+            ' or when either of them fails.
             If frmWait.Visible = False Then frmWait.Visible = True
             CloseForm = True
             EditBulkItems()
@@ -89,6 +89,7 @@ Partial Public Class frmEMIF
             If frmWait.Visible = True Then frmWait.Visible = False
 
         Catch ex As Exception
+            If frmWait.Visible = True Then frmWait.Visible = False
             MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
         End Try
     End Sub
@@ -280,7 +281,7 @@ Partial Public Class frmEMIF
         ' Code 46 is the ASCII full stop. KeyPress fires before the character reaches the text, so
         ' Text.Length here is the length without the point. RestrictTxt above was called with the
         ' flag as it stood before this point was typed.
-        If C = 46 Then
+        If C = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
 
             ' This leaves room for two digits after the point. With "12" typed, MaxLength becomes
@@ -306,11 +307,11 @@ Partial Public Class frmEMIF
 
     Private Sub txtFixedPostage_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFixedPostage.LostFocus
         Dim d As Decimal = 0
-        If txtFixedPostage.Text.Length > 0 Then
+        If txtFixedPostage.Text.Length > 0 AndAlso Decimal.TryParse(txtFixedPostage.Text, d) Then
             ' Decimal.Round uses banker's rounding and never adds digits. "2.345" becomes 2.34,
-            ' "2.355" becomes 2.36, "5.1" stays 5.1 and "5" stays 5. Text that CDec cannot parse
-            ' under the current culture raises an exception from this handler.
-            d = Decimal.Round((CDec(txtFixedPostage.Text)), 2)
+            ' "2.355" becomes 2.36, "5.1" stays 5.1 and "5" stays 5. Text that cannot be parsed
+            ' under the current culture is left as it is.
+            d = Decimal.Round(d, 2)
             txtFixedPostage.Text = d
 
             ' A rounded value such as 1234.56 can be longer than five characters. The limit still
@@ -333,7 +334,7 @@ Partial Public Class frmEMIF
         Dim C As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(C, DecimalPoint)
 
-        If C = 46 Then
+        If C = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
 
             If txtPostByLocACT.Text.Length <= 0 Then
@@ -353,8 +354,8 @@ Partial Public Class frmEMIF
 
     Private Sub txtPostByLocACT_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPostByLocACT.LostFocus
         Dim d As Decimal = 0
-        If txtPostByLocACT.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtPostByLocACT.Text)), 2)
+        If txtPostByLocACT.Text.Length > 0 AndAlso Decimal.TryParse(txtPostByLocACT.Text, d) Then
+            d = Decimal.Round(d, 2)
             txtPostByLocACT.Text = d
 
             If txtPostByLocACT.Text.Contains(".") Then
@@ -372,7 +373,7 @@ Partial Public Class frmEMIF
         Dim C As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(C, DecimalPoint)
 
-        If C = 46 Then
+        If C = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
 
             If txtPostByLocNSW.Text.Length <= 0 Then
@@ -392,8 +393,8 @@ Partial Public Class frmEMIF
 
     Private Sub txtPostByLocNSW_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPostByLocNSW.LostFocus
         Dim d As Decimal = 0
-        If txtPostByLocNSW.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtPostByLocNSW.Text)), 2)
+        If txtPostByLocNSW.Text.Length > 0 AndAlso Decimal.TryParse(txtPostByLocNSW.Text, d) Then
+            d = Decimal.Round(d, 2)
             txtPostByLocNSW.Text = d
 
             If txtPostByLocNSW.Text.Contains(".") Then
@@ -411,7 +412,7 @@ Partial Public Class frmEMIF
         Dim C As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(C, DecimalPoint)
 
-        If C = 46 Then
+        If C = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
 
             If txtPostByLocVIC.Text.Length <= 0 Then
@@ -431,8 +432,8 @@ Partial Public Class frmEMIF
 
     Private Sub txtPostByLocVIC_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPostByLocVIC.LostFocus
         Dim d As Decimal = 0
-        If txtPostByLocVIC.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtPostByLocVIC.Text)), 2)
+        If txtPostByLocVIC.Text.Length > 0 AndAlso Decimal.TryParse(txtPostByLocVIC.Text, d) Then
+            d = Decimal.Round(d, 2)
             txtPostByLocVIC.Text = d
 
             If txtPostByLocVIC.Text.Contains(".") Then
@@ -450,7 +451,7 @@ Partial Public Class frmEMIF
         Dim C As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(C, DecimalPoint)
 
-        If C = 46 Then
+        If C = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
 
             If txtPostByLocQLD.Text.Length <= 0 Then
@@ -470,8 +471,8 @@ Partial Public Class frmEMIF
 
     Private Sub txtPostByLocQLD_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPostByLocQLD.LostFocus
         Dim d As Decimal = 0
-        If txtPostByLocQLD.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtPostByLocQLD.Text)), 2)
+        If txtPostByLocQLD.Text.Length > 0 AndAlso Decimal.TryParse(txtPostByLocQLD.Text, d) Then
+            d = Decimal.Round(d, 2)
             txtPostByLocQLD.Text = d
 
             If txtPostByLocQLD.Text.Contains(".") Then
@@ -489,7 +490,7 @@ Partial Public Class frmEMIF
         Dim C As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(C, DecimalPoint)
 
-        If C = 46 Then
+        If C = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
 
             If txtPostByLocSA.Text.Length <= 0 Then
@@ -509,8 +510,8 @@ Partial Public Class frmEMIF
 
     Private Sub txtPostByLocSA_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPostByLocSA.LostFocus
         Dim d As Decimal = 0
-        If txtPostByLocSA.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtPostByLocSA.Text)), 2)
+        If txtPostByLocSA.Text.Length > 0 AndAlso Decimal.TryParse(txtPostByLocSA.Text, d) Then
+            d = Decimal.Round(d, 2)
             txtPostByLocSA.Text = d
 
             If txtPostByLocSA.Text.Contains(".") Then
@@ -528,7 +529,7 @@ Partial Public Class frmEMIF
         Dim C As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(C, DecimalPoint)
 
-        If C = 46 Then
+        If C = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
 
             If txtPostByLocWA.Text.Length <= 0 Then
@@ -548,8 +549,8 @@ Partial Public Class frmEMIF
 
     Private Sub txtPostByLocWA_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPostByLocWA.LostFocus
         Dim d As Decimal = 0
-        If txtPostByLocWA.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtPostByLocWA.Text)), 2)
+        If txtPostByLocWA.Text.Length > 0 AndAlso Decimal.TryParse(txtPostByLocWA.Text, d) Then
+            d = Decimal.Round(d, 2)
             txtPostByLocWA.Text = d
 
             If txtPostByLocWA.Text.Contains(".") Then
@@ -567,7 +568,7 @@ Partial Public Class frmEMIF
         Dim C As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(C, DecimalPoint)
 
-        If C = 46 Then
+        If C = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
 
             If txtPostByLocNT.Text.Length <= 0 Then
@@ -587,8 +588,8 @@ Partial Public Class frmEMIF
 
     Private Sub txtPostByLocNT_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPostByLocNT.LostFocus
         Dim d As Decimal = 0
-        If txtPostByLocNT.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtPostByLocNT.Text)), 2)
+        If txtPostByLocNT.Text.Length > 0 AndAlso Decimal.TryParse(txtPostByLocNT.Text, d) Then
+            d = Decimal.Round(d, 2)
             txtPostByLocNT.Text = d
 
             If txtPostByLocNT.Text.Contains(".") Then
@@ -606,7 +607,7 @@ Partial Public Class frmEMIF
         Dim C As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(C, DecimalPoint)
 
-        If C = 46 Then
+        If C = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
 
             If txtPostByLocTAS.Text.Length <= 0 Then
@@ -626,8 +627,8 @@ Partial Public Class frmEMIF
 
     Private Sub txtPostByLocTAS_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPostByLocTAS.LostFocus
         Dim d As Decimal = 0
-        If txtPostByLocTAS.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtPostByLocTAS.Text)), 2)
+        If txtPostByLocTAS.Text.Length > 0 AndAlso Decimal.TryParse(txtPostByLocTAS.Text, d) Then
+            d = Decimal.Round(d, 2)
             txtPostByLocTAS.Text = d
 
             If txtPostByLocTAS.Text.Contains(".") Then
