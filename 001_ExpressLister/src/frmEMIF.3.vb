@@ -58,11 +58,17 @@ Partial Public Class frmEMIF
             Dim height2 As Integer = 0
             Dim width2 As Integer = 0
 
-            ' The text converts implicitly to Integer here. The boxes must hold numbers, or the
-            ' conversion throws instead of returning a code.
-            length2 = txtLength.Text
-            height2 = txtHeight.Text
-            width2 = txtWidth.Text
+            ' The text converts implicitly to Integer here. A box that does not hold a number
+            ' within the Integer range returns 402.
+            Try
+                length2 = txtLength.Text
+                height2 = txtHeight.Text
+                width2 = txtWidth.Text
+            Catch ex As InvalidCastException
+                Return 402
+            Catch ex As OverflowException
+                Return 402
+            End Try
 
             ' Length must be the longest side; equal sides pass.
             If length2 < height2 Or length2 < width2 Then
