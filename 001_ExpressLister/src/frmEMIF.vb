@@ -666,10 +666,10 @@ Partial Public Class frmEMIF
 
     Private Sub txtPostage_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPostage.LostFocus
         Dim cost As Decimal = 0
-        If Me.txtPostage.Text.Length > 0 Then
+        If Me.txtPostage.Text.Length > 0 AndAlso Decimal.TryParse(Me.txtPostage.Text, cost) Then
             ' Decimal.Round rounds half to even, so 3.456 becomes 3.46 and 2.345 becomes 2.34.
             ' Typing an amount also unticks free postage.
-            cost = Decimal.Round(CType(Me.txtPostage.Text, Decimal), 2)
+            cost = Decimal.Round(cost, 2)
             Me.txtPostage.Text = CType(cost, String)
             Me.chkFreePostage.Checked = False
         End If
