@@ -97,9 +97,12 @@ Public Class frmEbayList
                 Dim sr As System.IO.StreamReader
                 Dim sFileData As String
                 sr = System.IO.File.OpenText(Application.StartupPath + "\UserCat.xml")
-                sFileData = sr.ReadToEnd
-                ws.SaveUserCat(iUserNum, sFileData)
-                sr.Close()
+                Try
+                    sFileData = sr.ReadToEnd
+                    ws.SaveUserCat(iUserNum, sFileData)
+                Finally
+                    sr.Close()
+                End Try
             End If
             ' The grid is unbound even when the upload is skipped.
             Me.dgvMapList.DataSource = Nothing
@@ -496,6 +499,7 @@ Public Class frmEbayList
 
             Dim mapItemMan As ItemManager = itemMan
             Dim matchFound As Boolean = False
+            Dim nodesToRemove As New ArrayList()
 
             iUnMappedItem = 0   'Initialize unmapped items
             ' While this is True, frmWaitingMap_FormClosing cancels every close of the waiting
@@ -557,8 +561,11 @@ Public Class frmEbayList
                     ' Every node with a non-empty item ID is removed from the document whether or
                     ' not it was matched, so a later run does not process it again. Nodes with an
                     ' empty item ID stay in the file.
-                    docElement.RemoveChild(nodList)
+                    nodesToRemove.Add(nodList)
                 End If
+            Next
+            For Each nodList In nodesToRemove
+                docElement.RemoveChild(nodList)
             Next
             oDoc.Save(strFilePath)
 
