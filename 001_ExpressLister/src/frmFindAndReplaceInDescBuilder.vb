@@ -78,7 +78,7 @@ Public Class frmFindAndReplaceInDescBuilder
             FoundPos = FoundPos + 1
 
         Catch ex As Exception
-
+            FoundPos = 0
         End Try
     End Sub
 
@@ -127,15 +127,14 @@ Public Class frmFindAndReplaceInDescBuilder
             Dim sReplaceText As String = ""
             sReplaceText = cbxQuickReplace.Text.Trim
 
-            ' After the replacement, the search restarts from the top of the text, not from the
-            ' replaced spot.
-            FoundPos = 0
+            ' After the replacement, the search continues from the end of the replaced text.
 
             If IsReplaceInCombobox(sReplaceText) = False Then
                 cbxQuickReplace.Items.Add(sReplaceText)
             End If
 
             ReplaceSelectedText(cbxQuickReplace.Text.Trim)
+            FoundPos = frmSpellChecker.rtbSource.SelectionStart
             SearchText(cbxQuickFind.Text.Trim())
         Catch ex As Exception
 

@@ -88,6 +88,14 @@ Public Class ItemTests
                                    fr.cbxQuickFind.Text = "good"
                                    fr.cbxQuickReplace.Text = "fine"
                                    fr.btnReplaceAll.PerformClick()
+                                   ' Replace goes on after the replaced text, so "fine" becomes "finer" once.
+                                   fr.cbxQuickFind.Text = "fine"
+                                   fr.cbxQuickReplace.Text = "finer"
+                                   fr.btnQuickFindNext.PerformClick()
+                                   fr.btnReplace.PerformClick()
+                                   fr.btnReplace.PerformClick()
+                                   Assert.Contains("in finer shape", s.rtbSource.Text)
+                                   fr.ReplaceAll("finer", "fine")
                                    s.tsbViewSource.PerformClick()
                                    ' The caret goes to the end of the text, where the image and paste go.
                                    Dim tb As TextBox = s.editor.Controls.OfType(Of TextBox)().First()
