@@ -17,13 +17,13 @@ Public Class frmInsertURLImage
 
     Public Event DownloadURLImage(ByVal PercentDownloaded As Integer)
     ''' <summary>
-    ''' Handles the form's own event. DoEvents lets the bar repaint, because the download loop runs
+    ''' Handles the form's own event. Refresh repaints the bar, because the download loop runs
     ''' on the UI thread.
     ''' </summary>
     Public Sub UpdatePBDownloadImage(ByVal PercentDownloaded As Integer) Handles Me.DownloadURLImage
         Try
             pbDownloadImg.Value = PercentDownloaded
-            Application.DoEvents()
+            StatusStrip1.Refresh()
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "vShop Manager")
         End Try
@@ -32,7 +32,7 @@ Public Class frmInsertURLImage
         Try
             Dim iFileSize As Long
             iFileSize = 0
-            Dim fs As System.IO.FileStream
+            Dim fs As System.IO.FileStream = Nothing
             Dim StrPicSavePath As String
             StrPicSavePath = "C:\Temp\ThumbPic.jpg"
             Dim iBytesRead As Integer
@@ -44,7 +44,7 @@ Public Class frmInsertURLImage
             Dim byteBuffer(256) As Byte
             Dim webreq As System.Net.WebRequest
             Dim webre As System.Net.WebResponse
-            Dim ReadStream As System.IO.Stream
+            Dim ReadStream As System.IO.Stream = Nothing
             Try
                 Me.pbDownloadImg.Visible = True
                 Me.pbDownloadImg.Value = 0
@@ -83,6 +83,8 @@ Public Class frmInsertURLImage
                 BitmapViewer1.Bitmap.LoadThumbnail(StrPicSavePath, 357, 251)
                 Me.pbDownloadImg.Visible = False
             Catch ex As Exception
+                If fs IsNot Nothing Then fs.Close()
+                If ReadStream IsNot Nothing Then ReadStream.Close()
                 Me.pbDownloadImg.Visible = False
                 MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
