@@ -144,9 +144,9 @@ Partial Public Class frmMainForm
             OpenFileDialog1.FileName = ""
             OpenFileDialog1.Filter = "Executable files(*.exe)|*.exe"
             If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-                ' Only names ending in lower-case ".exe" reach Preview. Any other name is dropped
-                ' without a message.
-                If OpenFileDialog1.FileName.EndsWith(".exe") Then
+                ' Only names ending in ".exe", in any letter case, reach Preview. Any other name is
+                ' dropped without a message.
+                If OpenFileDialog1.FileName.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then
                     strBrowser = OpenFileDialog1.FileName
                     Preview(strBrowser)
                 End If
@@ -203,6 +203,7 @@ Partial Public Class frmMainForm
                 EditMultipleItems()
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, , "Express Lister")
         End Try
     End Sub
     ''' <summary>
