@@ -11,6 +11,7 @@ Partial Public Class frmMainForm
 
     Public Sub AutoUpdate_CheckCatVer2()
 
+        Dim ctlUpdateStarted As Boolean = False
         Try
             Thread.Sleep(100)
             Dim MySync As New TorviVioWS_Stage.EL2
@@ -362,6 +363,7 @@ Partial Public Class frmMainForm
 
             thd3 = New System.Threading.Thread(AddressOf DoUpdateControl)
             thd3.Start()
+            ctlUpdateStarted = True
             Exit Sub
 
         Catch thexp As System.Threading.ThreadAbortException
@@ -378,16 +380,20 @@ Partial Public Class frmMainForm
             MsgBox("The update has been aborted!", MsgBoxStyle.Critical, "Express Lister")
             Exit Sub
         Catch ex As Exception
-            ' Any other exception ends the check with no message. Finally still resets
-            ' IsWritingToFile and starts DoUpdateControl.
+            ' Any other exception ends the check with no message; it is written to the error log.
+            ' Finally still resets IsWritingToFile and starts DoUpdateControl.
+            el.WriteToErrorLog(ex.Message, ex.StackTrace, "MainForm")
+            DownloadComplete = True
             Exit Sub
         Finally
 
             IsWritingToFile = False
-            ' Finally runs on every exit, including the Exit Sub after thd3 starts. So after a
-            ' normal run DoUpdateControl is started on two threads.
-            Dim thd4 = New System.Threading.Thread(AddressOf DoUpdateControl)
-            thd4.Start()
+            ' Finally runs on every exit, including the Exit Sub after thd3 starts. DoUpdateControl
+            ' is started here only when thd3 was not started.
+            If Not ctlUpdateStarted Then
+                Dim thd4 = New System.Threading.Thread(AddressOf DoUpdateControl)
+                thd4.Start()
+            End If
 
         End Try
     End Sub
