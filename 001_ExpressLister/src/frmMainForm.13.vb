@@ -413,6 +413,8 @@ Partial Public Class frmMainForm
 
         Catch ex As Exception
             UploadComplete = True
+            el.WriteToErrorLog("Upload stopped: " & ex.Message, ex.StackTrace, "MainForm")
+            MsgBox("Upload stopped before all items were uploaded." & vbNewLine & ex.Message, MsgBoxStyle.Critical, "Express Lister")
             Dim wrp As New Thread(AddressOf DoUpdateControl)
             wrp.Start()
         Finally
