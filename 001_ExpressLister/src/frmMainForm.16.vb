@@ -369,7 +369,7 @@ Partial Public Class frmMainForm
                 Next dr
             Next dgvr
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
         End Try
     End Sub
 
@@ -511,7 +511,7 @@ Partial Public Class frmMainForm
             Call CopyItems()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
 
 
@@ -535,7 +535,7 @@ Partial Public Class frmMainForm
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
 
     End Sub
@@ -569,7 +569,7 @@ Partial Public Class frmMainForm
 
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
     End Sub
 
