@@ -45,8 +45,8 @@ Partial Public Class frmMainForm
             ' Details.xml must already exist. If it is missing or unreadable, the outer Catch
             ' shows the error and nothing is renewed.
             detailsds.ReadXml(sDetailsPath, XmlReadMode.ReadSchema)
-            ' Descriptions are read from the file's first table only. Changes here reach disk only
-            ' through the WriteXml call after both loops.
+            ' Descriptions are read from the file's first table only. Changes here reach disk
+            ' through the WriteXml call after each renewed item and after both loops.
             Dim dDetail As DataTable = detailsds.Tables(0)
             Dim strDetail As String = ""
 
@@ -93,7 +93,8 @@ Partial Public Class frmMainForm
                             d.Item("PayInst") = rowP.Item("PayInst")
                             d.Item("Postage") = rowP.Item("Postage")
                             ' CDbl throws on DBNull or non-numeric text. The outer Catch then
-                            ' stops every remaining item, and Details.xml is not written.
+                            ' stops every remaining item, and Details.xml keeps only the items
+                            ' renewed before it.
                             Dim dPostage As Double = CDbl(rowP.Item("Postage"))
                             ' Only these two postage values have a row in tbl_ItemDetails_ that
                             ' needs copying. Any other value copies nothing there.
@@ -170,8 +171,8 @@ Partial Public Class frmMainForm
 
                             'do the same for the detail table
                             Try
-                                ' A failure anywhere from here to the Catch is swallowed, and the
-                                ' old item is still removed below.
+                                ' A failure anywhere from here to the Catch stops the renewal, and
+                                ' the old item is kept.
                                 If Not dDetail Is Nothing Then
                                     ' This is reset for each item, so an item with no stored
                                     ' description gets an empty one instead of the previous item's
@@ -203,7 +204,7 @@ Partial Public Class frmMainForm
                                     FileIO.FileSystem.CreateDirectory(sPicPath & ItemID)
                                 End If
                                 'file 1
-                                If File.Exists(rowP.Item("PicData1")) Then
+                                If File.Exists(rowP.Item("PicData1").ToString) Then
                                     ' For example, with ItemID 1005 the copy goes to
                                     ' Pics\1005\1005_1.jpg. Overwriting is allowed, so a file left
                                     ' there earlier is replaced.
@@ -216,7 +217,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 2
-                                If File.Exists(rowP.Item("PicData1b")) Then
+                                If File.Exists(rowP.Item("PicData1b").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData1b"), sPicPath & ItemID & "\" & ItemID & "_1b.jpg", True)
                                     d.Item("PicData1b") = sPicPath & ItemID & "\" & ItemID & "_1b.jpg"
                                 Else
@@ -224,7 +225,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 3
-                                If File.Exists(rowP.Item("PicData2")) Then
+                                If File.Exists(rowP.Item("PicData2").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData2"), sPicPath & ItemID & "\" & ItemID & "_2.jpg", True)
                                     d.Item("PicData2") = sPicPath & ItemID & "\" & ItemID & "_2.jpg"
                                 Else
@@ -232,7 +233,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 4
-                                If File.Exists(rowP.Item("PicData2b")) Then
+                                If File.Exists(rowP.Item("PicData2b").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData2b"), sPicPath & ItemID & "\" & ItemID & "_2b.jpg", True)
                                     d.Item("PicData2b") = sPicPath & ItemID & "\" & ItemID & "_2b.jpg"
                                 Else
@@ -240,7 +241,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 5
-                                If File.Exists(rowP.Item("PicData3")) Then
+                                If File.Exists(rowP.Item("PicData3").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData3"), sPicPath & ItemID & "\" & ItemID & "_3.jpg", True)
                                     d.Item("PicData3") = sPicPath & ItemID & "\" & ItemID & "_3.jpg"
                                 Else
@@ -248,7 +249,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 6
-                                If File.Exists(rowP.Item("PicData3b")) Then
+                                If File.Exists(rowP.Item("PicData3b").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData3b"), sPicPath & ItemID & "\" & ItemID & "_3b.jpg", True)
                                     d.Item("PicData3b") = sPicPath & ItemID & "\" & ItemID & "_3b.jpg"
                                 Else
@@ -265,9 +266,11 @@ Partial Public Class frmMainForm
                                 End If
 
                             Catch ex As Exception
-                                ' If a step fails, the picture columns not yet reached keep the
-                                ' new row's defaults.
-                                Exit Try
+                                ' If a step fails, the new row and its postage details are taken
+                                ' back out and the error is passed on, so the old item is kept.
+                                dtToActivate.Rows.Remove(d)
+                                im.RemoveItemFromItemDetails(ItemID, MyLogin)
+                                Throw
                             End Try
 
 
@@ -278,6 +281,7 @@ Partial Public Class frmMainForm
                             ' have all used the current ItemID. The next renewed item uses
                             ' whatever ItemID holds after this call.
                             AutoGenerateID()
+                            detailsds.WriteXml(sDetailsPath, XmlWriteMode.WriteSchema)
 
 
                             ' Only the first matching parent row is renewed. Stopping here also
@@ -340,7 +344,7 @@ Partial Public Class frmMainForm
                             d.Item("PayInst") = rowP.Item("PayInst")
                             d.Item("Postage") = rowP.Item("Postage")
                             ' As above, CDbl failing here stops every remaining item, and
-                            ' Details.xml is not written.
+                            ' Details.xml keeps only the items renewed before it.
                             Dim dPostage As Double = CDbl(rowP.Item("Postage"))
                             If dPostage = -2 Or dPostage = -3 Then
                                 Dim dDetailsTable As DataTable
@@ -434,7 +438,7 @@ Partial Public Class frmMainForm
                                     FileIO.FileSystem.CreateDirectory(sPicPath & ItemID)
                                 End If
                                 'file 1
-                                If File.Exists(rowP.Item("PicData1")) Then
+                                If File.Exists(rowP.Item("PicData1").ToString) Then
                                     ' The copy is named after the new ItemID, for example
                                     ' Pics\1005\1005_1.jpg, and an existing file is overwritten.
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData1"), sPicPath & ItemID & "\" & ItemID & "_1.jpg", True)
@@ -444,7 +448,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 2
-                                If File.Exists(rowP.Item("PicData1b")) Then
+                                If File.Exists(rowP.Item("PicData1b").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData1b"), sPicPath & ItemID & "\" & ItemID & "_1b.jpg", True)
                                     d.Item("PicData1b") = sPicPath & ItemID & "\" & ItemID & "_1b.jpg"
                                 Else
@@ -452,7 +456,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 3
-                                If File.Exists(rowP.Item("PicData2")) Then
+                                If File.Exists(rowP.Item("PicData2").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData2"), sPicPath & ItemID & "\" & ItemID & "_2.jpg", True)
                                     d.Item("PicData2") = sPicPath & ItemID & "\" & ItemID & "_2.jpg"
                                 Else
@@ -460,7 +464,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 4
-                                If File.Exists(rowP.Item("PicData2b")) Then
+                                If File.Exists(rowP.Item("PicData2b").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData2b"), sPicPath & ItemID & "\" & ItemID & "_2b.jpg", True)
                                     d.Item("PicData2b") = sPicPath & ItemID & "\" & ItemID & "_2b.jpg"
                                 Else
@@ -468,7 +472,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 5
-                                If File.Exists(rowP.Item("PicData3")) Then
+                                If File.Exists(rowP.Item("PicData3").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData3"), sPicPath & ItemID & "\" & ItemID & "_3.jpg", True)
                                     d.Item("PicData3") = sPicPath & ItemID & "\" & ItemID & "_3.jpg"
                                 Else
@@ -476,7 +480,7 @@ Partial Public Class frmMainForm
                                 End If
 
                                 'file 6
-                                If File.Exists(rowP.Item("PicData3b")) Then
+                                If File.Exists(rowP.Item("PicData3b").ToString) Then
                                     FileIO.FileSystem.CopyFile(rowP.Item("PicData3b"), sPicPath & ItemID & "\" & ItemID & "_3b.jpg", True)
                                     d.Item("PicData3b") = sPicPath & ItemID & "\" & ItemID & "_3b.jpg"
                                 Else
@@ -491,8 +495,11 @@ Partial Public Class frmMainForm
                                 End If
 
                             Catch ex As Exception
-                                ' Failures are swallowed, and the old item is still removed below.
-                                Exit Try
+                                ' Failures take the new row and its postage details back out and are passed on,
+                                ' so the old item is kept.
+                                dtToActivate.Rows.Remove(d)
+                                im.RemoveItemFromItemDetails(ItemID, MyLogin)
+                                Throw
                             End Try
 
 
@@ -501,6 +508,7 @@ Partial Public Class frmMainForm
                             im.RemoveItemFromItemDetails(itemiddd, MyLogin)
                             ' The new ItemID must be used up by every step above before this runs.
                             AutoGenerateID()
+                            detailsds.WriteXml(sDetailsPath, XmlWriteMode.WriteSchema)
 
 
                             ' The first match ends the search, and dtParent is not enumerated
@@ -524,15 +532,15 @@ Partial Public Class frmMainForm
                 End If
 
             End If
-            ' The description changes are written back once, with their schema, so the next
-            ' ReadXml with ReadSchema can load them. If an exception happens earlier, the
-            ' in-memory tables keep their changes, but the file does not.
+            ' The description changes are written back after each item and here, with their
+            ' schema, so the next ReadXml with ReadSchema can load them. If an exception happens
+            ' earlier, the in-memory tables keep the failed item's changes, but the file does not.
             If Not detailsds Is Nothing Then
                 detailsds.WriteXml(sDetailsPath, XmlWriteMode.WriteSchema)
                 detailsds = Nothing
             End If
         Catch ex As Exception
-            ' Any failure outside the picture block ends up here, including a missing Details.xml
+            ' Any failure ends up here, including a failed picture copy, a missing Details.xml
             ' or a bad postage value. Items handled before it stay renewed.
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
