@@ -30,6 +30,7 @@ Partial Public Class frmMainForm
                 End If
             End If
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
 
     End Sub
@@ -52,7 +53,7 @@ Partial Public Class frmMainForm
             CopyItems()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
 
     End Sub
@@ -70,7 +71,7 @@ Partial Public Class frmMainForm
             ItemCopied.Clear()
             CopyItems()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
 
     End Sub
@@ -116,6 +117,7 @@ Partial Public Class frmMainForm
             End If
             EditMultipleItems()
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
 
         End Try
 
@@ -235,8 +237,8 @@ Partial Public Class frmMainForm
             frmHowToImportEL1.ShowDialog(Me)
             If frmHowToImportEL1.Result Then
                 If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                    ' EndsWith is case-sensitive here, so a name ending in ".XML" is rejected.
-                    If Not OpenFileDialog1.FileName.EndsWith(".xml") Then
+                    ' EndsWith ignores case here, so a name ending in ".XML" is accepted.
+                    If Not OpenFileDialog1.FileName.EndsWith(".xml", System.StringComparison.OrdinalIgnoreCase) Then
                         MsgBox("Sorry, this is not xml format file! Please try again!", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Express Lister")
                         Exit Sub
                     End If
@@ -284,6 +286,7 @@ Partial Public Class frmMainForm
             ' ImportComplete is set first.
             ImportComplete = True
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
     End Sub
 
