@@ -17,8 +17,8 @@ Partial Public Class frmMainForm
             OpenFileDialog1.FileName = ""
             OpenFileDialog1.Filter = "All XML files(*.xml)|*.xml"
             If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
-                ' The check is case-sensitive, so a file name ending in ".XML" is rejected.
-                If Not OpenFileDialog1.FileName.EndsWith(".xml") Then
+                ' The check ignores case, so a file name ending in ".XML" is accepted too.
+                If Not OpenFileDialog1.FileName.EndsWith(".xml", StringComparison.OrdinalIgnoreCase) Then
                     MsgBox("Sorry, this is not xml format file! Please try again!", MsgBoxStyle.Critical, "Express Lister")
                     Exit Sub
                 End If
@@ -71,7 +71,7 @@ Partial Public Class frmMainForm
         Catch exT As System.Threading.ThreadAbortException
             ImportComplete = True
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Express Lister")
         Finally
 
         End Try
@@ -134,7 +134,7 @@ Partial Public Class frmMainForm
                 ItemCopied.Clear()
                 CopyItems()
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Express Lister")
             End Try
         End If
 
@@ -154,7 +154,7 @@ Partial Public Class frmMainForm
                 ItemCopied.Clear()
                 CopyItems()
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Express Lister")
             End Try
         End If
     End Sub
@@ -171,7 +171,7 @@ Partial Public Class frmMainForm
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Express Lister")
         End Try
     End Sub
 
@@ -212,7 +212,7 @@ Partial Public Class frmMainForm
                 ItemCopied.Clear()
                 CopyItems()
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Express Lister")
             End Try
         End If
     End Sub
@@ -230,7 +230,7 @@ Partial Public Class frmMainForm
                 ItemCopied.Clear()
                 CopyItems()
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Express Lister")
             End Try
         End If
     End Sub
@@ -245,7 +245,7 @@ Partial Public Class frmMainForm
                 End If
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Express Lister")
         End Try
 
     End Sub
@@ -276,7 +276,7 @@ Partial Public Class frmMainForm
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, _
                ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
-        SplashScreen1.Opacity = 90
+        SplashScreen1.Opacity = 0.9
         SplashScreen1.TopMost = False
         SplashScreen1.Show()
     End Sub
