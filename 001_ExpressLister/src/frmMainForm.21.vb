@@ -254,6 +254,7 @@ Partial Public Class frmMainForm
                 strPic2b = ""
                 strPic3 = ""
                 strPic3b = ""
+                strDetail = ""
 
                 ' The first Detail row whose ItemID matches is used.
                 For Each drDetail In dtDetail.Rows
@@ -380,6 +381,7 @@ Partial Public Class frmMainForm
             UploadItems()
 
         Catch ex As Exception
+            frmWait.Visible = False
             MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
         End Try
     End Sub
