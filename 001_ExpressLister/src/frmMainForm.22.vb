@@ -119,6 +119,7 @@ Partial Class frmMainForm
             For Each drow In dgOverView.Rows
 
                 vItemID = drow.Cells("ItemID").Value
+                detail = ""
                 ' Reset for each item so a picture from the previous item is never sent with this
                 ' one.
                 PicData1 = ""
@@ -254,6 +255,7 @@ Partial Class frmMainForm
 
 
         Catch exp As Exception
+            frmWait.Visible = False
             MsgBox(exp.Message, MsgBoxStyle.Information, "Express Lister")
         End Try
 
