@@ -80,9 +80,9 @@ Partial Public Class frmMainForm
             If Not CompressedData Is Nothing Then
                 If CompressedData.Length > 0 Then
                     Dim RealData() As Byte = ConvertXML.Decompress(CompressedData)
-                    ' Each byte is decoded as ASCII, so any byte above 127 becomes '?' in the
-                    ' parsed text.
-                    mydataset.ReadXml(XmlReader.Create(New StringReader(Encoding.ASCII.GetString(RealData)), xmlSettings))
+                    ' The bytes are decoded as UTF-8, which reads ASCII unchanged and keeps
+                    ' characters above 127.
+                    mydataset.ReadXml(XmlReader.Create(New StringReader(Encoding.UTF8.GetString(RealData)), xmlSettings))
                     ' A response with no tables skips the loop but still reaches the completion
                     ' message.
                     If mydataset.Tables.Count > 0 Then
@@ -123,7 +123,7 @@ Partial Public Class frmMainForm
                                 CompressedPostageData = ExOz.GetCompressedPostageDetail(myRow("ItemID"))
                                 Dim PostageRealData() As Byte = ConvertXML.Decompress(CompressedPostageData)
                                 PostageData = New DataSet()
-                                PostageData.ReadXml(XmlReader.Create(New StringReader(Encoding.ASCII.GetString(PostageRealData)), xmlSettings))
+                                PostageData.ReadXml(XmlReader.Create(New StringReader(Encoding.UTF8.GetString(PostageRealData)), xmlSettings))
                             Else
                                 PostageData = Nothing
 
@@ -450,7 +450,17 @@ Partial Public Class frmMainForm
             End Try
 
         Catch ex As Exception
+            Try
+                If frmWaitingImport.InvokeRequired Then
+                    Me.Invoke(New DisposeWaitingImportForm(AddressOf DoDisposeWaitingImportForm))
+                Else
+                    frmWaitingImport.Invoke(New DisposeWaitingImportForm(AddressOf DoDisposeWaitingImportForm))
+                End If
+            Catch ex2 As Exception
+
+            End Try
             MsgBox(ex.Message)
+            ShowImportTarget()
         End Try
     End Sub
     Private Sub SellingItemsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SellingItemsToolStripMenuItem.Click

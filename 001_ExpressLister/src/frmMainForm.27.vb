@@ -539,6 +539,13 @@ Partial Public Class frmMainForm
         RecordActivity(sMessage)
         MsgBox(sMessage, MsgBoxStyle.Information, "Express Lister")
 
+        ShowImportTarget()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the import or download folder (TargetImportTable) in the grid, from any thread.
+    ''' </summary>
+    Private Sub ShowImportTarget()
         Try
             If Me.dgOverView.InvokeRequired Then
                 Me.Invoke(New UpdateDGV(AddressOf DoUpdateDGV))
