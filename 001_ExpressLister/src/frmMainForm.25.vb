@@ -45,7 +45,7 @@ Partial Public Class frmMainForm
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
         End Try
     End Sub
 
@@ -64,7 +64,7 @@ Partial Public Class frmMainForm
             My.Forms.frmSelectDownloadItemIDs.ShowDialog(Me)
 
             If bDownloadCancel = True Then 'cancel button is clicked
-
+                My.Forms.frmWait.Hide()
                 Exit Sub
             End If
 
@@ -307,7 +307,7 @@ Partial Public Class frmMainForm
             For Each dt In im.GetItemMan.Tables
                 ' Only tables whose name ends with the current user name are kept. Recycle-bin
                 ' tables are left out.
-                If dt.TableName.EndsWith(MyLogin.GetUserName()) And Not dt.TableName.StartsWith("tbl_RecycleBin") Then
+                If dt.TableName.EndsWith("_" & MyLogin.GetUserName()) And Not dt.TableName.StartsWith("tbl_RecycleBin") Then
 
 
                     ' Only tables with an ItemID column count as item tables; all other tables are
@@ -474,13 +474,23 @@ Partial Public Class frmMainForm
         Dim i As Integer = 0
         Dim j As Integer = 0
         For Each dt In ds.Tables
-            dt.TableName = dt.TableName.Replace(MyLogin.GetUserName(), sNewUN)
+            ' Only the user's own tables, whose names end in "_" and the old name, are renamed.
+            If dt.TableName.EndsWith("_" & MyLogin.GetUserName()) Then
+                dt.TableName = dt.TableName.Substring(0, dt.TableName.Length - MyLogin.GetUserName().Length) & sNewUN
+            End If
             For i = 0 To dt.Rows.Count - 1
                 For j = 0 To dt.Columns.Count - 1
-                    ' Each cell is turned into text and every occurrence of the old name is
-                    ' replaced. For example, old "ann" and new "bob" turn "UserDat\ann\1.jpg" into
-                    ' "UserDat\bob\1.jpg".
-                    dt.Rows(i).Item(j) = dt.Rows(i).Item(j).ToString.Replace(MyLogin.GetUserName(), sNewUN)
+                    ' A text cell holding the old name, such as the seller or the user's name in
+                    ' tbl_Users, gets the new one. In other text cells the old user folder in paths
+                    ' is replaced. For example, old "ann" and new "bob" turn "UserDat\ann\1.jpg"
+                    ' into "UserDat\bob\1.jpg".
+                    If TypeOf dt.Rows(i).Item(j) Is String Then
+                        If CStr(dt.Rows(i).Item(j)) = MyLogin.GetUserName() Then
+                            dt.Rows(i).Item(j) = sNewUN
+                        Else
+                            dt.Rows(i).Item(j) = CStr(dt.Rows(i).Item(j)).Replace("UserDat\" & MyLogin.GetUserName() & "\", "UserDat\" & sNewUN & "\")
+                        End If
+                    End If
                 Next
             Next
         Next
