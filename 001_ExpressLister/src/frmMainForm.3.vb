@@ -166,7 +166,7 @@ Partial Public Class frmMainForm
             End If
             ' The search covers the whole subtree under the parent, not only direct siblings, so a
             ' name used anywhere in that branch is refused.
-            nd = GetNodeByText(e.Node.Parent.Nodes, str)
+            nd = GetNodeByText(If(e.Node.Parent Is Nothing, Me.tvItemMan.Nodes, e.Node.Parent.Nodes), str)
 
             If nd Is Nothing Then
                 ' No clash was found, so the new label is kept and editing stays enabled.
@@ -350,7 +350,7 @@ Partial Public Class frmMainForm
                 End If
 
                 If nd.Nodes.Count > 0 Then
-                    ExistInTreeView(nd, nddrag)
+                    If ExistInTreeView(nd, nddrag) = 1 Then Return 1
                 End If
 
                 If Trim(nd.Text) = Trim(nddrag.Text) Then
@@ -468,7 +468,7 @@ Partial Public Class frmMainForm
                 DeleteTreeNode()
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")
         End Try
     End Sub
 End Class
