@@ -260,7 +260,7 @@ Partial Public Class frmMainForm
     ''' 10:00 ends at 10:00 seven days on. A DBNull Duration throws InvalidCastException.
     ''' </summary>
     Public Sub ModifyStartTime()
-        For Each row As DataRow In im.ItemMan.Tables("tbl_OA").Rows
+        For Each row As DataRow In im.ItemMan.Tables("tbl_OA_" & MyLogin.GetUserName).Rows
             row("StartTime") = Now()
             row("EndTime") = Now().AddDays(CInt(row("Duration")))
         Next
