@@ -58,8 +58,8 @@ Partial Public Class frmMainForm
                 ' The import works on a copy in C:\Temp because that copy is rewritten below; the
                 ' chosen file itself is not rewritten.
                 FileIO.FileSystem.CopyFile(strFile, "C:\Temp\import.csv", True)
+                strFile = "C:\Temp\import.csv"
             End If
-            strFile = "C:\Temp\import.csv"
             str = System.IO.File.OpenText(strFile)
             Dim strs As String = str.ReadToEnd
             str.Close()
@@ -747,7 +747,7 @@ Partial Public Class frmMainForm
                                 Dim tCountP As Integer
                                 Dim sValueP() As String
                                 Dim strPIC As String
-                                Dim strPicData As Stream
+                                Dim strPicData As Stream = Nothing
 
                                 strPIC = CStr(x(iPicCol))
                                 ' URLs are separated by ";" and only the first three are used. An
@@ -799,6 +799,7 @@ Partial Public Class frmMainForm
                                             ' decode leaves that picture's PicData paths unset,
                                             ' and the import moves on to the next picture and row.
                                             AddMissingImg(a.ItemID.ToString, a.Title, ex.Message)
+                                            If Not strPicData Is Nothing Then strPicData.Close()
                                         End Try
                                     Case 2
                                         Try
@@ -833,6 +834,7 @@ Partial Public Class frmMainForm
                                             'ignore; not reading anything from ebay data
                                             el.WriteToErrorLog("Try to import pic1: " & ex.Message, "", "")
                                             AddMissingImg(a.ItemID.ToString, a.Title, ex.Message)
+                                            If Not strPicData Is Nothing Then strPicData.Close()
                                         End Try
                                         Try
                                             strPicData = myWebClient.OpenRead(sValueP(1))
@@ -866,6 +868,7 @@ Partial Public Class frmMainForm
                                             'ignore; not reading anything from ebay data
                                             el.WriteToErrorLog("Try to import pic2: " & ex.Message, "", "")
                                             AddMissingImg(a.ItemID.ToString, a.Title, ex.Message)
+                                            If Not strPicData Is Nothing Then strPicData.Close()
                                         End Try
                                     Case Is >= 3
                                         Try
@@ -900,6 +903,7 @@ Partial Public Class frmMainForm
                                             'ignore; not reading anything from ebay data
                                             el.WriteToErrorLog("Try to import pic1: " & ex.Message, "", "")
                                             AddMissingImg(a.ItemID.ToString, a.Title, ex.Message)
+                                            If Not strPicData Is Nothing Then strPicData.Close()
                                         End Try
 
                                         Try
@@ -934,6 +938,7 @@ Partial Public Class frmMainForm
                                             'ignore; not reading anything from ebay data
                                             el.WriteToErrorLog("Try to import pic2: " & ex.Message, "", "")
                                             AddMissingImg(a.ItemID.ToString, a.Title, ex.Message)
+                                            If Not strPicData Is Nothing Then strPicData.Close()
                                         End Try
 
                                         Try
@@ -968,9 +973,11 @@ Partial Public Class frmMainForm
                                             'ignore; not reading anything from ebay data
                                             el.WriteToErrorLog("Try to import pic3: " & ex.Message, "", "")
                                             AddMissingImg(a.ItemID.ToString, a.Title, ex.Message)
+                                            If Not strPicData Is Nothing Then strPicData.Close()
                                         End Try
 
                                 End Select
+                                myWebClient.Dispose()
                             End If
                         End If
                     End If
@@ -1735,11 +1742,12 @@ Partial Public Class frmMainForm
                     MsgBoxStyle.Information, "Error")
         Finally
             ' The reader may already be closed on the success path, and closing it again has no
-            ' effect. FolderInUse is reset on every path.
+            ' effect. FolderInUse and IsWritingToFile are reset on every path.
             If Not str Is Nothing Then
                 str.Close()
             End If
             FolderInUse = False
+            IsWritingToFile = False
             dsItemDetails.Dispose()
         End Try
 
