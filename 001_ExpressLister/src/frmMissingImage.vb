@@ -30,9 +30,12 @@ Public Class frmMissingImage
             If iresult = MsgBoxResult.Cancel Then
                 e.Cancel = True
             ElseIf iresult = MsgBoxResult.Yes Then
-                ' If the user cancels the save dialog, bSaved stays False but the form still
-                ' closes.
+                ' If the user cancels the save dialog or the save fails, bSaved stays False and
+                ' the close is cancelled.
                 SaveMissingImageData()
+                If bSaved = False Then
+                    e.Cancel = True
+                End If
             Else
                 Me.Dispose()
             End If
@@ -145,6 +148,9 @@ Public Class frmMissingImage
 
                 dsMissingImage = New DataSet
                 dtExportData = CreateExportDataTable()
+                If dtExportData Is Nothing Then
+                    Return
+                End If
                 dsMissingImage.Tables.Add(dtExportData)
                 ' WriteSchema embeds the schema, so ItemID keeps its Int32 type when the file is
                 ' read back.
@@ -192,6 +198,7 @@ Public Class frmMissingImage
 
             Return missingImgDataTable
         Catch ex As Exception
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Information)
             Return Nothing
         End Try
 
