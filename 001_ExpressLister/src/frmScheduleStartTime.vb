@@ -45,6 +45,10 @@ Public Class frmScheduleStartTime
         Try
             If Me.rdoSchedule.Checked = True Then
                 'ScheduleStartTime
+                If frmMainForm.dgOverView.SelectedRows.Count <= 0 And Me.chkApplyAllItems.Checked = False Then
+                    MsgBox("Please select item(s) to apply scheduled start time or tick apply to all items checkbox!", MsgBoxStyle.Information, "Express Lister")
+                    Exit Sub
+                End If
                 Dim HourScheduled As Integer
                 Dim MinsSchedled As Integer
 
