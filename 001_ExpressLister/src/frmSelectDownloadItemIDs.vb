@@ -58,10 +58,14 @@ Public Class frmSelectDownloadItemIDs
             CheckBox1.Checked = False
             cboDownloaded.Enabled = False
             ' period.bin holds one line, the index, read back when the dialog is next shown.
-            Dim stw As New IO.StreamWriter(Application.StartupPath + "\period.bin")
-            stw.WriteLine(cboPeriod.SelectedIndex)
-            stw.Flush()
-            stw.Close()
+            Try
+                Dim stw As New IO.StreamWriter(Application.StartupPath + "\period.bin")
+                stw.WriteLine(cboPeriod.SelectedIndex)
+                stw.Flush()
+                stw.Close()
+            Catch ioex As Exception
+
+            End Try
 
             LoadPreviewList()
             If lvSoldList.Items.Count > 0 And Not lvSoldList.CheckedItems Is Nothing Then
@@ -87,8 +91,8 @@ Public Class frmSelectDownloadItemIDs
             ' yields Nothing.
             If compresseddata.Length > 0 Then
                 bytes = CC.Decompress(compresseddata)
-                ' ASCII decoding turns every byte above 127 into "?".
-                ds.ReadXml(New IO.StringReader(System.Text.Encoding.ASCII.GetString(bytes)))
+                ' UTF-8 reads ASCII unchanged and keeps characters above 127.
+                ds.ReadXml(New IO.StringReader(System.Text.Encoding.UTF8.GetString(bytes)))
             End If
 
             Return ds
