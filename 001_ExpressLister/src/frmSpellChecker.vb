@@ -206,11 +206,17 @@ Public Class frmSpellChecker
             ' When the clipboard holds no HTML, this call fails and nothing is inserted.
             rtf = System.Windows.Forms.Clipboard.GetData(DataFormats.Html).ToString()
             ' HTML read from the clipboard starts with a header of offsets ahead of the markup, so
-            ' the text is cut from "<!DOCTYPE". If that tag is absent or at position 0, the whole
-            ' string is inserted.
+            ' the text is cut from "<!DOCTYPE". If that tag is absent, only the marked fragment is
+            ' taken; if it is at position 0, the whole string is inserted.
             Dim i As Integer = rtf.IndexOf("<!DOCTYPE")
             If i > 0 Then
                 rtf = rtf.Substring(i)
+            ElseIf i < 0 Then
+                Dim s As Integer = rtf.IndexOf("<!--StartFragment-->")
+                Dim f As Integer = rtf.IndexOf("<!--EndFragment-->")
+                If s >= 0 AndAlso f > s Then
+                    rtf = rtf.Substring(s + 20, f - s - 20)
+                End If
             End If
             editor.insertHtmlTextAtCursor(rtf)
         Catch ex As Exception
