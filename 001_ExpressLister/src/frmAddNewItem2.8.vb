@@ -25,6 +25,7 @@ Partial Public Class frmAddNewItem2
                     txtFixedPostage.MaxLength = 5
                 End If
             End If
+            Me.ErrorProvider1.SetError(txtFixedPostage, "")
         Catch ex As Exception
             Me.ErrorProvider1.SetError(txtFixedPostage, "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
         End Try
@@ -92,6 +93,7 @@ Partial Public Class frmAddNewItem2
                     txtPostByLocACT.MaxLength = 5
                 End If
             End If
+            Me.ErrorProvider1.SetError(txtPostByLocACT, "")
         Catch ex As Exception
             Me.ErrorProvider1.SetError(txtPostByLocACT, "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
         End Try
@@ -146,6 +148,7 @@ Partial Public Class frmAddNewItem2
                     txtPostByLocNSW.MaxLength = 5
                 End If
             End If
+            Me.ErrorProvider1.SetError(txtPostByLocNSW, "")
         Catch ex As Exception
             Me.ErrorProvider1.SetError(txtPostByLocNSW, "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
         End Try
@@ -191,6 +194,7 @@ Partial Public Class frmAddNewItem2
                     txtPostByLocVIC.MaxLength = 5
                 End If
             End If
+            Me.ErrorProvider1.SetError(txtPostByLocVIC, "")
         Catch ex As Exception
             Me.ErrorProvider1.SetError(txtPostByLocVIC, "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
         End Try
@@ -236,6 +240,7 @@ Partial Public Class frmAddNewItem2
                     txtPostByLocQLD.MaxLength = 5
                 End If
             End If
+            Me.ErrorProvider1.SetError(txtPostByLocQLD, "")
         Catch ex As Exception
             Me.ErrorProvider1.SetError(txtPostByLocQLD, "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
         End Try
@@ -281,6 +286,7 @@ Partial Public Class frmAddNewItem2
                     txtPostByLocSA.MaxLength = 5
                 End If
             End If
+            Me.ErrorProvider1.SetError(txtPostByLocSA, "")
         Catch ex As Exception
             Me.ErrorProvider1.SetError(txtPostByLocSA, "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
         End Try
@@ -328,6 +334,7 @@ Partial Public Class frmAddNewItem2
                     txtPostByLocWA.MaxLength = 5
                 End If
             End If
+            Me.ErrorProvider1.SetError(txtPostByLocWA, "")
         Catch ex As Exception
             Me.ErrorProvider1.SetError(txtPostByLocWA, "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
         End Try
@@ -374,6 +381,7 @@ Partial Public Class frmAddNewItem2
                     txtPostByLocNT.MaxLength = 5
                 End If
             End If
+            Me.ErrorProvider1.SetError(txtPostByLocNT, "")
         Catch ex As Exception
             Me.ErrorProvider1.SetError(txtPostByLocNT, "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
         End Try
@@ -420,6 +428,7 @@ Partial Public Class frmAddNewItem2
                     txtPostByLocTAS.MaxLength = 5
                 End If
             End If
+            Me.ErrorProvider1.SetError(txtPostByLocTAS, "")
         Catch ex As Exception
             Me.ErrorProvider1.SetError(txtPostByLocTAS, "Postage is not valid. Please enter an amount ($0.00 - $99999.00)")
         End Try
