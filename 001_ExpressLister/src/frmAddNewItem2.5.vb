@@ -446,7 +446,7 @@ Partial Public Class frmAddNewItem2
 
         ' Text.Length is read before the point is inserted, so length plus 3 leaves room for the
         ' point and two decimals: "1234" gets MaxLength 7 and allows "1234.56".
-        If keyz = 46 Then 'decimal key
+        If keyz = 46 AndAlso Not e.Handled Then 'decimal key
             DecimalPoint = True
             If txtStartPrice.Text.Length <= 0 Then
                 txtStartPrice.MaxLength = 7
@@ -494,7 +494,7 @@ Partial Public Class frmAddNewItem2
         keyz = Asc(e.KeyChar)
         e.Handled = RestrictTxt(keyz, DecimalPoint)
 
-        If keyz = 46 Then 'decimal key
+        If keyz = 46 AndAlso Not e.Handled Then 'decimal key
             DecimalPoint = True
             If txtBuyNow.Text.Length <= 0 Then
                 txtBuyNow.MaxLength = 7
@@ -540,7 +540,7 @@ Partial Public Class frmAddNewItem2
         keyz = Asc(e.KeyChar)
         e.Handled = RestrictTxt(keyz, DecimalPoint)
 
-        If keyz = 46 Then 'decimal key
+        If keyz = 46 AndAlso Not e.Handled Then 'decimal key
             DecimalPoint = True
             If txtBidIncre.Text.Length <= 0 Then
                 txtBidIncre.MaxLength = 7
@@ -590,7 +590,7 @@ Partial Public Class frmAddNewItem2
         keyz = Asc(e.KeyChar)
         e.Handled = RestrictTxt(keyz, DecimalPoint)
 
-        If keyz = 46 Then 'decimal key
+        If keyz = 46 AndAlso Not e.Handled Then 'decimal key
             DecimalPoint = True
             If txtPostage.Text.Length <= 0 Then
                 ' Postage allows 5 characters before the point, so "12345" accepts up to

@@ -687,8 +687,8 @@ Partial Public Class frmAddNewItem2
         Dim keyVal As Integer = Microsoft.VisualBasic.Asc(e.KeyChar)
         ' RestrictTxt is given the DecimalPoint state from before this key.
         e.Handled = RestrictTxt(keyVal, DecimalPoint)
-        If keyVal = 46 Then
-            ' DecimalPoint is set even if RestrictTxt rejected the key. The TextChanged handler
+        If keyVal = 46 AndAlso Not e.Handled Then
+            ' DecimalPoint is set only when RestrictTxt let the point through. The TextChanged handler
             ' recomputes it from the text once the text changes.
             DecimalPoint = True
             ' With empty text the limit is 5. With up to 5 characters it is the length plus 3,

@@ -52,7 +52,7 @@ Partial Public Class frmAddNewItem2
         ' so far. Up to five characters allow two more after the point: "12" gives a limit of 5
         ' ("12.34"), and "12345" gives a limit of 8 ("12345.67"). With six or more the limit drops
         ' to 5. A lower MaxLength does not cut existing text, but it stops further typing.
-        If KeyAsc = 46 Then 'if user inputs "." set max length and set decimaPoint to true
+        If KeyAsc = 46 AndAlso Not e.Handled Then 'if user inputs "." set max length and set decimaPoint to true
             DecimalPoint = True
             If txtPostByLocACT.Text.Length <= 0 Then
                 txtPostByLocACT.MaxLength = 5
@@ -118,7 +118,7 @@ Partial Public Class frmAddNewItem2
         Dim KeyAsc As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(KeyAsc, Me.DecimalPoint)
 
-        If KeyAsc = 46 Then 'if user inputs "." set max length and set decimaPoint to true
+        If KeyAsc = 46 AndAlso Not e.Handled Then 'if user inputs "." set max length and set decimaPoint to true
             DecimalPoint = True
             If txtPostByLocNSW.Text.Length <= 0 Then
                 txtPostByLocNSW.MaxLength = 5
@@ -164,7 +164,7 @@ Partial Public Class frmAddNewItem2
         Dim KeyAsc As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(KeyAsc, DecimalPoint)
 
-        If KeyAsc = 46 Then 'if user inputs "." set max length and set decimaPoint to true
+        If KeyAsc = 46 AndAlso Not e.Handled Then 'if user inputs "." set max length and set decimaPoint to true
             DecimalPoint = True
             If txtPostByLocVIC.Text.Length <= 0 Then
                 txtPostByLocVIC.MaxLength = 5
@@ -210,7 +210,7 @@ Partial Public Class frmAddNewItem2
         Dim KeyAsc As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(KeyAsc, DecimalPoint)
 
-        If KeyAsc = 46 Then 'if user inputs "." set max length and set decimaPoint to true
+        If KeyAsc = 46 AndAlso Not e.Handled Then 'if user inputs "." set max length and set decimaPoint to true
             DecimalPoint = True
             If txtPostByLocQLD.Text.Length <= 0 Then
                 txtPostByLocQLD.MaxLength = 5
@@ -256,7 +256,7 @@ Partial Public Class frmAddNewItem2
         Dim KeyAsc As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(KeyAsc, DecimalPoint)
 
-        If KeyAsc = 46 Then 'if user inputs "." set max length and set decimaPoint to true
+        If KeyAsc = 46 AndAlso Not e.Handled Then 'if user inputs "." set max length and set decimaPoint to true
             DecimalPoint = True
             If txtPostByLocSA.Text.Length <= 0 Then
                 txtPostByLocSA.MaxLength = 5
@@ -304,7 +304,7 @@ Partial Public Class frmAddNewItem2
         Dim KeyAsc As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(KeyAsc, DecimalPoint)
 
-        If KeyAsc = 46 Then 'if user inputs "." set max length and set decimaPoint to true
+        If KeyAsc = 46 AndAlso Not e.Handled Then 'if user inputs "." set max length and set decimaPoint to true
             DecimalPoint = True
             If txtPostByLocWA.Text.Length <= 0 Then
                 txtPostByLocWA.MaxLength = 5
@@ -351,7 +351,7 @@ Partial Public Class frmAddNewItem2
         Dim KeyAsc As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(KeyAsc, DecimalPoint)
 
-        If KeyAsc = 46 Then 'if user inputs "." set max length and set decimaPoint to true
+        If KeyAsc = 46 AndAlso Not e.Handled Then 'if user inputs "." set max length and set decimaPoint to true
             DecimalPoint = True
             If txtPostByLocNT.Text.Length <= 0 Then
                 txtPostByLocNT.MaxLength = 5
@@ -398,7 +398,7 @@ Partial Public Class frmAddNewItem2
         Dim KeyAsc As Integer = Asc(e.KeyChar)
         e.Handled = RestrictTxt(KeyAsc, DecimalPoint)
 
-        If KeyAsc = 46 Then 'if user inputs "." set max length and set decimaPoint to true
+        If KeyAsc = 46 AndAlso Not e.Handled Then 'if user inputs "." set max length and set decimaPoint to true
             DecimalPoint = True
             If txtPostByLocTAS.Text.Length <= 0 Then
                 txtPostByLocTAS.MaxLength = 5

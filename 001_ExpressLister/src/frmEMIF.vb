@@ -682,7 +682,7 @@ Partial Public Class frmEMIF
         key = Asc(e.KeyChar)
 
         e.Handled = RestrictTxt(key, DecimalPoint)
-        If key = 46 Then
+        If key = 46 AndAlso Not e.Handled Then
             DecimalPoint = True
             If Not (Me.txtPostage.Text.Length > 0) Then
                 Me.txtPostage.MaxLength = 5
