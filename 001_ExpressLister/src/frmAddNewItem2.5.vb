@@ -145,12 +145,12 @@ Partial Public Class frmAddNewItem2
 
     End Sub
     ''' <summary>
-    ''' DoEvents lets the bar repaint while the download runs on the UI thread.
+    ''' Refresh repaints the bar while the download runs on the UI thread.
     ''' </summary>
     Public Sub UpdatePBDownloadImage(ByVal PercentDownloaded As Integer) Handles Me.DownloadURLImage
         Try
             pbDownloadImg.Value = PercentDownloaded
-            Application.DoEvents()
+            StatusStrip1.Refresh()
         Catch ex As Exception
             ' A value outside the bar's Minimum to Maximum range throws here and is only reported,
             ' so the download carries on.
