@@ -149,7 +149,7 @@ Public Class XMLConverter
             End If
             Dim decompressed As Byte() = Decompress(result)
             Dim catDs As New DataSet
-            catDs.ReadXml(New StringReader(System.Text.Encoding.ASCII.GetString(decompressed)))
+            catDs.ReadXml(New StringReader(System.Text.Encoding.UTF8.GetString(decompressed)))
             ' The flag is raised while the temp file and encrypted copy are being written and
             ' cleared once both are done, or on an error.
             If fMain IsNot Nothing Then fMain.IsWritingToFile = True

@@ -102,7 +102,7 @@ Partial Public Class EL2Service
     ''' <summary>
     ''' What every Byte() answer carries: GZip of the DataSet's XML with its inline schema, in
     ''' ASCII (other characters as character references), with no declaration and no byte-order
-    ''' mark, as the client's Encoding.ASCII decoding needs.
+    ''' mark, as the client, which decodes the bytes as text, needs.
     ''' </summary>
     Public Shared Function Compress(ByVal ds As DataSet) As Byte()
         Dim xml As New MemoryStream
