@@ -64,8 +64,8 @@ Partial Public Class frmMainForm
     Public Sub ExportItemsXML(ByVal ds As DataSet, ByVal sPath As String)
         Try
             Dim fileName As String = sPath
-            ' Case-sensitive, so "data.XML" becomes "data.XML.xml".
-            If fileName.EndsWith(".xml") = False Then
+            ' Letter case is ignored, so "data.XML" stays as it is.
+            If fileName.EndsWith(".xml", StringComparison.OrdinalIgnoreCase) = False Then
                 fileName = fileName + ".xml"
             End If
             ds.WriteXml(fileName, XmlWriteMode.WriteSchema)

@@ -437,9 +437,9 @@ Partial Class frmMainForm
             OpenFileDialog1.FileName = ""
             OpenFileDialog1.Filter = "Executable files(*.exe)|*.exe"
             If OpenFileDialog1.ShowDialog = DialogResult.OK Then
-                ' The check is case-sensitive, so a file ending in ".EXE" opens nothing and shows
-                ' no message.
-                If OpenFileDialog1.FileName.EndsWith(".exe") Then
+                ' The check ignores letter case, so a file ending in ".EXE" is opened too. Any other
+                ' name opens nothing and shows no message.
+                If OpenFileDialog1.FileName.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then
                     BrowserPath = OpenFileDialog1.FileName
                     Preview(BrowserPath)
                 End If

@@ -202,7 +202,7 @@ Partial Public Class frmMainForm
             SaveFileDialog1.Filter = "CSV files (*.csv)|*.csv"
             If SaveFileDialog1.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
             Dim sPath As String = SaveFileDialog1.FileName
-            If Not sPath.EndsWith(".csv") Then sPath = sPath & ".csv"
+            If Not sPath.EndsWith(".csv", StringComparison.OrdinalIgnoreCase) Then sPath = sPath & ".csv"
 
             ' The fields ticked in frmExportCSV, in the order of its list.
             Dim alFields As ArrayList = frmExportCSV.CheckedFields
@@ -337,8 +337,8 @@ Partial Public Class frmMainForm
                 End If
             Next
 
-            ' The check is case-sensitive, so "backup.XML" becomes "backup.XML.xml".
-            If Not sPath.EndsWith(".xml") Then sPath = sPath & ".xml"
+            ' The check ignores letter case, so "backup.XML" stays as it is.
+            If Not sPath.EndsWith(".xml", StringComparison.OrdinalIgnoreCase) Then sPath = sPath & ".xml"
 
             ds.WriteXml(sPath, XmlWriteMode.WriteSchema)
 
