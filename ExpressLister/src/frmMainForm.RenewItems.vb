@@ -30,7 +30,7 @@ Partial Public Class frmMainForm
             ' up the table of the same name in the item manager's DataSet.
             dtParent = im.GetItemMan.Tables(dgOverView.DataSource.ToString)
 
-            Dim itemiddd As String = ""
+            Dim oldItemID As String = ""
             Dim dtToActivate As DataTable
             ' Renewed copies are added to this table, not to the list they came from.
             dtToActivate = im.GetItemMan.Tables("tbl_OA_" & MyLogin.GetUserName)
@@ -62,14 +62,14 @@ Partial Public Class frmMainForm
                     ' A fresh row is built for each grid row, but it is only added to dtToActivate
                     ' when a match is found.
                     d = dtToActivate.NewRow
-                    ' itemiddd holds the old item number. The new number comes from the form's
+                    ' oldItemID holds the old item number. The new number comes from the form's
                     ' ItemID.
-                    itemiddd = row.Cells("ItemID").Value
+                    oldItemID = row.Cells("ItemID").Value
                     'loop thru row in parent data table until itemID
                     For Each rowP As DataRow In dtParent.Rows
                         ' Items are matched as strings, so the grid value and the table value must
                         ' format the same way.
-                        If itemiddd = CStr(rowP.Item("ItemID")) Then
+                        If oldItemID = CStr(rowP.Item("ItemID")) Then
                             d.Item("Seller") = rowP.Item("Seller")
                             d.Item("StartTime") = rowP.Item("StartTime")
                             d.Item("EndTime") = rowP.Item("EndTime")
@@ -101,9 +101,9 @@ Partial Public Class frmMainForm
                             If dPostage = -2 Or dPostage = -3 Then
                                 Dim dDetailsTable As DataTable
                                 dDetailsTable = im.GetItemMan.Tables("tbl_ItemDetails_" & MyLogin.GetUserName)
-                                ' itemiddd is placed in the filter without quotes, so it is
+                                ' oldItemID is placed in the filter without quotes, so it is
                                 ' compared as a number. Only the first matching row is copied.
-                                Dim foundrowid() As DataRow = dDetailsTable.Select("ItemID = " & itemiddd)
+                                Dim foundrowid() As DataRow = dDetailsTable.Select("ItemID = " & oldItemID)
                                 If Not foundrowid Is Nothing Then
                                     If foundrowid.Length > 0 Then
                                         Dim rowITemDet As DataRow
@@ -275,8 +275,8 @@ Partial Public Class frmMainForm
 
 
                             'now delete the row from the parent datatable by calling for the remove function for this row
-                            im.RemoveItemFromTable(itemiddd, sListName)
-                            im.RemoveItemFromItemDetails(itemiddd, MyLogin)
+                            im.RemoveItemFromTable(oldItemID, sListName)
+                            im.RemoveItemFromItemDetails(oldItemID, MyLogin)
                             ' This runs only after the new rows, the description and the pictures
                             ' have all used the current ItemID. The next renewed item uses
                             ' whatever ItemID holds after this call.
@@ -315,12 +315,12 @@ Partial Public Class frmMainForm
                 i = rowSel.Count
                 For Each row In rowSel
                     d = dtToActivate.NewRow
-                    itemiddd = row.Cells("ItemID").Value
+                    oldItemID = row.Cells("ItemID").Value
                     'loop thru row in parent data table until itemID
                     For Each rowP As DataRow In dtParent.Rows
-                        ' Items are matched as strings, as above. itemiddd is the old number, and
+                        ' Items are matched as strings, as above. oldItemID is the old number, and
                         ' ItemID is the new one.
-                        If itemiddd = CStr(rowP.Item("ItemID")) Then
+                        If oldItemID = CStr(rowP.Item("ItemID")) Then
                             d.Item("Seller") = rowP.Item("Seller")
                             d.Item("StartTime") = rowP.Item("StartTime")
                             d.Item("EndTime") = rowP.Item("EndTime")
@@ -351,7 +351,7 @@ Partial Public Class frmMainForm
                                 dDetailsTable = im.GetItemMan.Tables("tbl_ItemDetails_" & MyLogin.GetUserName)
                                 ' The filter holds an unquoted number. Only the first match is
                                 ' copied, under the new ItemID.
-                                Dim foundrowid() As DataRow = dDetailsTable.Select("ItemID = " & itemiddd)
+                                Dim foundrowid() As DataRow = dDetailsTable.Select("ItemID = " & oldItemID)
                                 If Not foundrowid Is Nothing Then
                                     If foundrowid.Length > 0 Then
                                         Dim rowITemDet As DataRow
@@ -504,8 +504,8 @@ Partial Public Class frmMainForm
 
 
                             'now delete the row from the parent datatable by calling for the remove function for this row
-                            im.RemoveItemFromTable(itemiddd, sListName)
-                            im.RemoveItemFromItemDetails(itemiddd, MyLogin)
+                            im.RemoveItemFromTable(oldItemID, sListName)
+                            im.RemoveItemFromItemDetails(oldItemID, MyLogin)
                             ' The new ItemID must be used up by every step above before this runs.
                             AutoGenerateID()
                             detailsds.WriteXml(sDetailsPath, XmlWriteMode.WriteSchema)
