@@ -8,7 +8,7 @@ Public Class ServiceListingTests
     Public Sub New(ByVal fx As ServiceFixture)
     End Sub
 
-    ''' <summary>One item row of tbl_UploadList_demo as frmMainForm.13 sends it, with the postage and list-till-sold tables beside it.</summary>
+    ''' <summary>One item row of tbl_UploadList_demo as frmMainForm.StartUploading sends it, with the postage and list-till-sold tables beside it.</summary>
     Private Shared Function UploadSet(ByVal itemID As Integer, ByVal status As String) As DataSet
         Dim t As New DataTable("tbl_UploadList_demo")
         For Each spec As String In ("Seller Title SubTitle Status Suburb State Postcode PayMethod PayInst PostLoc PostInst PicFileName PicLoc CatID CatTree " &
