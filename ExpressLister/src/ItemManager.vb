@@ -1015,7 +1015,7 @@ Public Class ItemManager
         Try
             For Each dt As DataTable In dsItemMan.Tables
                 If dt.TableName.EndsWith(MyLogin.GetUserName) Then
-                    If dt.TableName <> "tbl_LastCat_" + MyLogin.GetUserName And dt.TableName <> "CatVer_" + MyLogin.GetUserName And dt.TableName <> "AutoUpdate_" + MyLogin.GetUserName And dt.TableName <> "tbl_ActivityLog_" + MyLogin.GetUserName And dt.TableName <> "tbl_ListTillSold_" + MyLogin.GetUserName And dt.TableName <> "tbl_ItemDetails_" + MyLogin.GetUserName Then
+                    If IsItemTable(dt.TableName, MyLogin.GetUserName) Then
                         Dim aRow As DataRow
                         For Each aRow In dt.Rows
                             If ItemID = aRow("ItemID") Then
@@ -1040,7 +1040,7 @@ Public Class ItemManager
 
         For Each dsi In dsItemMan.Tables
             If dsi.TableName.EndsWith(Login.GetUserName) Then
-                If dsi.TableName <> "tbl_LastCat_" + Login.GetUserName And dsi.TableName <> "CatVer_" + Login.GetUserName And dsi.TableName <> "AutoUpdate_" + Login.GetUserName And dsi.TableName <> "tbl_ActivityLog_" + Login.GetUserName And dsi.TableName <> "tbl_ListTillSold_" + Login.GetUserName And dsi.TableName <> "tbl_ItemDetails_" + Login.GetUserName Then
+                If IsItemTable(dsi.TableName, Login.GetUserName) Then
                     Dim aRow As DataRow
                     For Each aRow In dsi.Rows
                         If ItemID = aRow("ItemID") Then
@@ -1067,7 +1067,7 @@ Public Class ItemManager
         Dim x As Integer = 0
         For Each dsi In dsItemMan.Tables
             If dsi.TableName.EndsWith(Login.GetUserName) Then
-                If dsi.TableName <> "tbl_LastCat_" + Login.GetUserName And dsi.TableName <> "CatVer_" + Login.GetUserName And dsi.TableName <> "AutoUpdate_" + Login.GetUserName And dsi.TableName <> "tbl_ActivityLog_" + Login.GetUserName And dsi.TableName <> "tbl_ListTillSold_" + Login.GetUserName And dsi.TableName <> "tbl_ItemDetails_" + Login.GetUserName Then
+                If IsItemTable(dsi.TableName, Login.GetUserName) Then
                     For Each arow In dsi.Rows
                         For x = 0 To bnum - 1
                             If itemID(x) = arow("ItemID") Then
