@@ -11,7 +11,6 @@ Partial Public Class frmMainForm
 
     Public Sub AutoUpdate_CheckCatVer2()
 
-        Dim ctlUpdateStarted As Boolean = False
         Try
             Thread.Sleep(100)
             Dim MySync As New TorviVioWS_Stage.EL2
@@ -360,12 +359,6 @@ Partial Public Class frmMainForm
                
             End If
 
-
-            thd3 = New System.Threading.Thread(AddressOf DoUpdateControl)
-            thd3.Start()
-            ctlUpdateStarted = True
-            Exit Sub
-
         Catch thexp As System.Threading.ThreadAbortException
 
             ' defined UploadComplete so if Cart Items Count is greater than those available uploading will be finished
@@ -388,12 +381,10 @@ Partial Public Class frmMainForm
         Finally
 
             IsWritingToFile = False
-            ' Finally runs on every exit, including the Exit Sub after thd3 starts. DoUpdateControl
-            ' is started here only when thd3 was not started.
-            If Not ctlUpdateStarted Then
-                Dim thd4 = New System.Threading.Thread(AddressOf DoUpdateControl)
-                thd4.Start()
-            End If
+            ' Finally runs on every exit, so DoUpdateControl is started once whichever way the
+            ' check ends.
+            thd3 = New System.Threading.Thread(AddressOf DoUpdateControl)
+            thd3.Start()
 
         End Try
     End Sub
