@@ -46,7 +46,8 @@ Partial Public Class frmMainForm
             ' shows the error and nothing is renewed.
             detailsds.ReadXml(sDetailsPath, XmlReadMode.ReadSchema)
             ' Descriptions are read from the file's first table only. Changes here reach disk
-            ' through the WriteXml call after each renewed item and after both loops.
+            ' through the WriteXml call after each renewed item, with their schema, so the next
+            ' ReadXml with ReadSchema can load them. A failed item's changes stay in memory only.
             Dim dDetail As DataTable = detailsds.Tables(0)
             Dim strDetail As String = ""
 
@@ -531,13 +532,6 @@ Partial Public Class frmMainForm
                     MsgBox(i & " item have been renewed and placed in My Items folder", MsgBoxStyle.Information, "Express Lister")
                 End If
 
-            End If
-            ' The description changes are written back after each item and here, with their
-            ' schema, so the next ReadXml with ReadSchema can load them. If an exception happens
-            ' earlier, the in-memory tables keep the failed item's changes, but the file does not.
-            If Not detailsds Is Nothing Then
-                detailsds.WriteXml(sDetailsPath, XmlWriteMode.WriteSchema)
-                detailsds = Nothing
             End If
         Catch ex As Exception
             ' Any failure ends up here, including a failed picture copy, a missing Details.xml
