@@ -208,12 +208,7 @@ Public Class frmScheduleStartTime
 
     Sub ApplyScheduleStartTime()
         Try
-            Dim cntSelectedItems As Integer = frmMainForm.dgOverView.SelectedRows.Count
-            Dim msgItemSelection As String = "Please select item(s) to apply scheduled start time or tick apply to all items checkbox!"
-            If cntSelectedItems <= 0 And Me.chkApplyAllItems.Checked = False Then
-                MsgBox(msgItemSelection, MsgBoxStyle.Information, "Express Lister")
-                Exit Sub
-            End If
+            ' btnOK_Click has already refused an empty selection without the apply-to-all box.
             If Me.chkApplyAllItems.Checked = True Then
                 Call ChangeAllItemsToScheduleStartTime(cToday)
             Else
