@@ -457,13 +457,15 @@ Partial Public Class frmAddNewItem2
         txtLength.SelectAll()
     End Sub
     Private Sub txtLength_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLength.LostFocus
-        Dim CurrencyValue As Decimal = 0
-        If txtLength.Text.Length > 0 Then
-            ' There is no Try here, so text that does not parse as a Decimal throws out of this
-            ' handler instead of setting an error.
-            CurrencyValue = Decimal.Round(CType(txtLength.Text, Decimal), 2)
-            txtLength.Text = CurrencyValue
-        End If
+        Try
+            Dim CurrencyValue As Decimal = 0
+            If txtLength.Text.Length > 0 Then
+                CurrencyValue = Decimal.Round(CType(txtLength.Text, Decimal), 2)
+                txtLength.Text = CurrencyValue
+            End If
+        Catch ex As Exception
+            ' Text that is no number stays as typed; the postage check refuses it on save.
+        End Try
     End Sub
 
     Private Sub txtHeight_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtHeight.TextChanged
@@ -477,11 +479,15 @@ Partial Public Class frmAddNewItem2
         txtHeight.SelectAll()
     End Sub
     Private Sub txtHeight_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtHeight.LostFocus
-        Dim CurrencyValue As Decimal = 0
-        If txtHeight.Text.Length > 0 Then
-            CurrencyValue = Decimal.Round(CType(txtHeight.Text, Decimal), 2)
-            txtHeight.Text = CurrencyValue
-        End If
+        Try
+            Dim CurrencyValue As Decimal = 0
+            If txtHeight.Text.Length > 0 Then
+                CurrencyValue = Decimal.Round(CType(txtHeight.Text, Decimal), 2)
+                txtHeight.Text = CurrencyValue
+            End If
+        Catch ex As Exception
+            ' Text that is no number stays as typed; the postage check refuses it on save.
+        End Try
     End Sub
 
     Private Sub txtWidth_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtWidth.TextChanged
@@ -495,11 +501,15 @@ Partial Public Class frmAddNewItem2
         txtWidth.SelectAll()
     End Sub
     Private Sub txtWidth_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtWidth.LostFocus
-        Dim CurrencyValue As Decimal = 0
-        If txtWidth.Text.Length > 0 Then
-            CurrencyValue = Decimal.Round(CType(txtWidth.Text, Decimal), 2)
-            txtWidth.Text = CurrencyValue
-        End If
+        Try
+            Dim CurrencyValue As Decimal = 0
+            If txtWidth.Text.Length > 0 Then
+                CurrencyValue = Decimal.Round(CType(txtWidth.Text, Decimal), 2)
+                txtWidth.Text = CurrencyValue
+            End If
+        Catch ex As Exception
+            ' Text that is no number stays as typed; the postage check refuses it on save.
+        End Try
     End Sub
     Private Sub gboWeightAndDimension_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles gboWeightAndDimension.Leave
         If Me.cboWeight.SelectedIndex > -1 Then

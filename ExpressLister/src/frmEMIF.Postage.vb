@@ -652,13 +652,16 @@ Partial Public Class frmEMIF
         txtLength.SelectAll()
     End Sub
     Private Sub txtLength_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtLength.LostFocus
-        Dim d As Decimal = 0
-        If txtLength.Text.Length > 0 Then
-            ' This uses the same two-place banker's rounding as the price fields. Text that cannot
-            ' be parsed raises an exception here.
-            d = Decimal.Round((CDec(txtLength.Text)), 2)
-            txtLength.Text = d
-        End If
+        Try
+            Dim d As Decimal = 0
+            If txtLength.Text.Length > 0 Then
+                ' This uses the same two-place banker's rounding as the price fields.
+                d = Decimal.Round((CDec(txtLength.Text)), 2)
+                txtLength.Text = d
+            End If
+        Catch ex As Exception
+            ' Text that is no number stays as typed; the postage check refuses it on save.
+        End Try
     End Sub
     Private Sub txtHeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtHeight.KeyPress
         Dim C As Integer = Asc(e.KeyChar)
@@ -668,11 +671,15 @@ Partial Public Class frmEMIF
         txtHeight.SelectAll()
     End Sub
     Private Sub txtHeight_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtHeight.LostFocus
-        Dim d As Decimal = 0
-        If txtHeight.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtHeight.Text)), 2)
-            txtHeight.Text = d
-        End If
+        Try
+            Dim d As Decimal = 0
+            If txtHeight.Text.Length > 0 Then
+                d = Decimal.Round((CDec(txtHeight.Text)), 2)
+                txtHeight.Text = d
+            End If
+        Catch ex As Exception
+            ' Text that is no number stays as typed; the postage check refuses it on save.
+        End Try
     End Sub
     Private Sub txtWidth_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtWidth.KeyPress
         Dim C As Integer = Asc(e.KeyChar)
@@ -684,11 +691,15 @@ Partial Public Class frmEMIF
     End Sub
 
     Private Sub txtWidth_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtWidth.LostFocus
-        Dim d As Decimal = 0
-        If txtWidth.Text.Length > 0 Then
-            d = Decimal.Round((CDec(txtWidth.Text)), 2)
-            txtWidth.Text = d
-        End If
+        Try
+            Dim d As Decimal = 0
+            If txtWidth.Text.Length > 0 Then
+                d = Decimal.Round((CDec(txtWidth.Text)), 2)
+                txtWidth.Text = d
+            End If
+        Catch ex As Exception
+            ' Text that is no number stays as typed; the postage check refuses it on save.
+        End Try
     End Sub
 
     '------------------------- Validate Postage ----------------------------

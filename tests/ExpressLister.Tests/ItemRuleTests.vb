@@ -160,6 +160,11 @@ Public Class ItemRuleTests
                                w.cboPostageType.SelectedIndex = kind
                                If kind = 3 Then
                                    w.cboWeight.SelectedIndex = 4
+                                   ' Pasted text that is no number stays, for the save's check.
+                                   w.txtLength.Focus()
+                                   w.txtLength.Text = "Parcel"
+                                   w.txtHeight.Focus()
+                                   Assert.Equal("Parcel", w.txtLength.Text)
                                    w.txtLength.Text = "40"
                                    w.txtHeight.Text = "20"
                                    w.txtWidth.Text = "10"

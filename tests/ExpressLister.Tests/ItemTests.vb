@@ -206,6 +206,13 @@ Public Class ItemTests
                            f.btnSelectItem.PerformClick()
                            Assert.Equal({"Chair B"}, f.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
                            f.cbxCat.SelectedIndex = f.cbxCat.Items.IndexOf("2001-->Computers\Laptops")
+                           ' Pasted text that is no number stays, for the save's check.
+                           f.cboPostageType.SelectedIndex = 3
+                           f.txtLength.Focus()
+                           f.txtLength.Text = "Chair"
+                           f.txtHeight.Focus()
+                           Assert.Equal("Chair", f.txtLength.Text)
+                           f.txtLength.Text = ""
                            f.cboPostageType.SelectedIndex = 1
                            f.txtFixedPostage.Text = "4.5"
                            f.chkWorldwide.Checked = True
