@@ -30,7 +30,7 @@ Partial Public Class frmMainForm
                 End If
                 Try
                     'if the thread for importing is running
-                    If thdImport.ThreadState = ThreadState.Running Then
+                    If thdImport.IsAlive Then
                         thdImport.Abort()
                     End If
                 Catch ex As ThreadAbortException

@@ -586,10 +586,8 @@ Partial Public Class frmMainForm
                     Me.frmWaiting.Invoke(New DisposeWaitingDownloadForm(AddressOf Me.DoDisposeWaitingDownloadForm))
                 End If
                 Try
-                    ' The state is compared for equality, so the abort happens only when it is
-                    ' exactly Running; a thread that is waiting, sleeping or marked Background is
-                    ' left alone.
-                    If thd.ThreadState = ThreadState.Running Then
+                    ' A live thread is stopped, also while it waits for the service.
+                    If thd.IsAlive Then
                         thd.Abort()
                     End If
                 Catch thdEx As ThreadAbortException

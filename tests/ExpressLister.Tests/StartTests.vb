@@ -51,8 +51,27 @@ Public Class StartTests
     Public Sub KnownUserWorksOfflineWhenTheServiceIsDown()
         App.Reset()
         Ui.Run(Sub() App.Start("demo", "demo123"))
-        Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = ServiceFixture.UnreachableUrl()
         Try
+            ' A service that takes the call and never answers: Cancel stops the waiting check.
+            Dim silent As New TcpListener(IPAddress.Loopback, 0)
+            silent.Start()
+            Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = "http://127.0.0.1:" & CType(silent.LocalEndpoint, IPEndPoint).Port & "/EL2.asmx"
+            Ui.Run(Sub()
+                       Dim main As frmMainForm = ExpressLister.My.MyProject.Forms.frmMainForm
+                       Dim cancel As New System.Windows.Forms.Timer With {.Interval = 500}
+                       AddHandler cancel.Tick, Sub()
+                                                   If main.btnCancelDownload IsNot Nothing AndAlso main.btnCancelDownload.Visible Then
+                                                       cancel.Stop()
+                                                       main.btnCancelDownload.PerformClick()
+                                                   End If
+                                               End Sub
+                       cancel.Start()
+                       App.Start("demo", "demo123")
+                       Dim check As Thread = CType(GetType(frmMainForm).GetField("thd", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(main), Thread)
+                       Assert.True(check.Join(10000))
+                   End Sub)
+            silent.Stop()
+            Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = ServiceFixture.UnreachableUrl()
             Ui.Run(Sub()
                        Dim main As frmMainForm = ExpressLister.My.MyProject.Forms.frmMainForm
                        ' A user still waiting after 20 s cancels the check.
