@@ -109,7 +109,7 @@ Partial Public Class frmMainForm
                     dgOverView.DataSource = cMappedTable
                     HideColsMappedTable()
                     dgvTableSourceName = dgOverView.DataSource.ToString
-                    tvItemMan.SelectedNode = tvItemMan.TopNode
+                    tvItemMan.SelectedNode = tvItemMan.Nodes(0)
                 End If
             End If
 

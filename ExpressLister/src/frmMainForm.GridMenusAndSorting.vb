@@ -118,7 +118,7 @@ Partial Public Class frmMainForm
                 dgOverView.DataSource = cMappedTable
                 HideColsMappedTable()
                 dgvTableSourceName = dgOverView.DataSource.ToString
-                tvItemMan.SelectedNode = tvItemMan.TopNode
+                tvItemMan.SelectedNode = tvItemMan.Nodes(0)
             End If
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.OkOnly, "Express Lister")

@@ -369,7 +369,7 @@ Partial Public Class frmMainForm
     End Sub
 
     Sub AddTreeNode(ByVal NewNode As TreeNode)
-        Me.tvItemMan.TopNode.Nodes.Add(NewNode)
+        Me.tvItemMan.Nodes(0).Nodes.Add(NewNode)
         ' Selecting the node scrolls it into view and raises the tree's selection events.
         tvItemMan.SelectedNode = NewNode
     End Sub

@@ -108,8 +108,8 @@ Public Class frmSearch
                 ' The checks run in this order, so a name containing both "tbl_OA" and "Table"
                 ' takes the first branch.
                 If tmp(1).Contains("tbl_OA") Then
-                    frmMainForm.tvItemMan.TopNode.BackColor = Color.LightGray
-                    frmMainForm.tvItemMan.TopNode.BackColor = Color.LightSalmon
+                    frmMainForm.tvItemMan.Nodes(0).BackColor = Color.LightGray
+                    frmMainForm.tvItemMan.Nodes(0).BackColor = Color.LightSalmon
                 ElseIf tmp(1).Contains("Table") Then
                     ' This assumes the name starts with "Table" and has an underscore after it.
                     ' The tag is the text between the two. Example: "Table42_name" gives indx = 7,

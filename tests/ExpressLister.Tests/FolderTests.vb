@@ -49,6 +49,15 @@ Public Class FolderTests
                    ' A folder made after the restart gets a table of its own.
                    Dim shelf As TreeNode = NewFolder(main, root, "Shelf")
                    Assert.NotEqual(CStr(root.Nodes(0).Tag), CStr(shelf.Tag))
+                   ' With the tree scrolled down, deleting a folder goes back to My Items.
+                   For i As Integer = 1 To 30
+                       NewFolder(main, root, "Shelf " & i)
+                   Next
+                   main.tvItemMan.SelectedNode = root.LastNode
+                   Assert.NotSame(root, main.tvItemMan.TopNode)
+                   main.DeleteToolStripMenuItem.PerformClick()
+                   Assert.Same(root, main.tvItemMan.SelectedNode)
+                   Assert.Equal("tbl_OA_demo", main.dgOverView.DataSource.ToString)
                End Sub)
     End Sub
 
