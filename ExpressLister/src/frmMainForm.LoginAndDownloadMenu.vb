@@ -123,6 +123,8 @@ Partial Public Class frmMainForm
                 MsgBox("Your internet connection is currently unavailable, please connect and try again.", MsgBoxStyle.Information, "Express Lister")
                 Exit Sub
             Catch ex As Exception
+                My.Forms.frmWait.Close()
+                MsgBox(ex.Message, MsgBoxStyle.Information, "Express Lister")
                 Exit Sub
             End Try
 

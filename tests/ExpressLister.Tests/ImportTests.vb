@@ -399,6 +399,16 @@ Public Class ImportTests
                    Assert.True(Ui.WaitFor(Function() Ui.Messages.Any(Function(m) m.StartsWith("Match Complete."))))
                    Assert.True(mainsOwn)
                    Assert.Equal("1002", CStr(FolderTable(main, "Imported Items (").Rows(0)("CatID")))
+                   ' An address with no scheme fails the service check with no web error: the
+                   ' wait ends with the error's message.
+                   Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = fx.Url.Replace("http://", "")
+                   Try
+                       main.ToolStripMenuItem1.PerformClick()
+                   Finally
+                       Global.ExpressListerUpdater.jalsania.My.MySettings.Default.TorviVioWS_Stage_EL2 = fx.Url
+                   End Try
+                   Assert.Contains("Invalid URI: The URI scheme is not valid.", Ui.Messages)
+                   Assert.False(Application.OpenForms.OfType(Of frmWait).Any(Function(f) f.Visible))
                End Sub)
     End Sub
 
