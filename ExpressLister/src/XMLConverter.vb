@@ -50,6 +50,8 @@ Public Class XMLConverter
             ' Close the underlying file.
             writer.Close()
         Catch ex As Exception
+        Finally
+            objCnn.Close()
         End Try
     End Sub
 
