@@ -83,14 +83,14 @@ Public Class ServiceFixture
         Return "http://127.0.0.1:" & closedPort & "/EL2.asmx"
     End Function
 
-    ''' <summary>Reads a compressed answer as the program does (XMLConverter.Decompress, then ASCII text into ReadXml).</summary>
+    ''' <summary>Reads a compressed answer as the program does (XMLConverter.Decompress, then UTF-8 text into ReadXml).</summary>
     Public Shared Function ReadCompressed(ByVal data() As Byte) As DataSet
         Dim xml As New MemoryStream
         Using zip As New GZipStream(New MemoryStream(data), CompressionMode.Decompress)
             zip.CopyTo(xml)
         End Using
         Dim ds As New DataSet
-        ds.ReadXml(New StringReader(Text.Encoding.ASCII.GetString(xml.ToArray())))
+        ds.ReadXml(New StringReader(Text.Encoding.UTF8.GetString(xml.ToArray())))
         Return ds
     End Function
 
