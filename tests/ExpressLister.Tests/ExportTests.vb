@@ -71,6 +71,20 @@ Friend Module MadeItems
         WhenVisible(Function(f) f.GetType.Name = "DialogForm",
                     Sub(f)
                         Dim dlg As Object = f.GetType.GetField("owner", flags).GetValue(f)
+                        ' Mono draws the folder's pictures on a thread that, holding a lock, waits for
+                        ' this one; closing the dialog takes that lock: stop the thread and let it finish.
+                        Dim view As Object = GetType(FileDialog).GetField("mwfFileView", flags).GetValue(dlg)
+                        Dim maker As Object = view.GetType.GetField("thumbCreator", flags).GetValue(view)
+                        If maker IsNot Nothing Then
+                            maker.GetType.GetField("stopped", flags).SetValue(maker, True)
+                            Dim gate As Object = maker.GetType.GetField("lockobject", flags).GetValue(maker)
+                            Ui.WaitFor(Function()
+                                           If Not Threading.Monitor.TryEnter(gate) Then Return False
+                                           Threading.Monitor.Exit(gate)
+                                           Return True
+                                       End Function)
+                            Ui.WaitFor(Function() False, 0.2)
+                        End If
                         CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dlg), ComboBox).Text = target
                         CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dlg), Button).PerformClick()
                     End Sub)
